@@ -46,3 +46,45 @@ insert into tbcwparam (namstr, valstr) values ('ysnownian', '2026'), ('ysnowyue'
 insert into tbsystyp (kind, val) values (N'公司名称', N'示例公司'), (N'公司地址', N'示例地址');
 insert into departments (SYSID, PREID, DEPNO, DEPNAM, 部門級別) values (1, 0, 'D01', N'财务部', 1);
 insert into employees (EMPNO, EMPNAM, DEPID, TRANT) values ('A001', N'管理员', 1, '1');
+
+-- The key of the row an insert just added, as SQL Server's scope_identity().
+create function scope_identity() returns bigint language sql as 'select lastval()';
+
+-- Signature pictures of the employees (cus: employee number).
+create table t_cusfiles (cus varchar(20) primary key, files bytea);
+
+-- Petty-cash accounts: HSTYP A cashier, B quota, C temporary; FREOK 1 closed; E4 the loan limit,
+-- E5 its rule (1 ask, 2 refuse, 3 no new loan while one is open).
+create table TBYSMONEY (
+    ITEMID serial primary key, YER integer, BMID bigint, BMNAM varchar(100), EMPID bigint,
+    EMPNAM varchar(50), HSTYP varchar(1), FREOK smallint default 0, E1 numeric(18, 2) default 0,
+    E2 numeric(18, 2) default 0, E3 numeric(18, 2) default 0, E4 numeric(18, 2) default 0,
+    E5 numeric(18, 2) default 0
+);
+
+-- Loans and advances (借款单), signed in three steps: 审核 SH, 确认 QR (paid out), 领导 LD.
+create table TBYSJK (
+    SYSBH bigserial primary key, BH varchar(20), DAT varchar(10), YER varchar(6), EMPID bigint,
+    GH varchar(20), NAM varchar(50), BM varchar(100), ZJLB varchar(50), ISJ numeric(18, 2),
+    DAY integer, NR varchar(200), MEMO varchar(200), CFGH bigint,
+    ZDRGH varchar(20), ZDRNAM varchar(50), ZDRDAT varchar(30),
+    SHZT varchar(20), SHGH varchar(20), SHNAM varchar(50), SHDAT varchar(30), SHPIC integer, SHPIC_F varchar(20),
+    QRZT varchar(20), QRGH varchar(20), QRNAM varchar(50), QRDAT varchar(30), QRPIC integer, QRPIC_F varchar(20),
+    LDZT varchar(20), LDGH varchar(20), LDNAM varchar(50), LDDAT varchar(30), LDPIC integer, LDPIC_F varchar(20)
+);
+-- Record numbers 0 and 1 stand for no record in the event log (tbsysevent.sysbh).
+alter sequence TBYSJK_SYSBH_seq restart with 2;
+
+-- The accounts with what their holder owes: DAT11234 the loans paid out and not yet returned.
+create view vTbysmoneyye as
+select m.*, coalesce((select sum(j.ISJ) from TBYSJK j where j.EMPID = m.EMPID and j.QRZT = N'已确认'), 0) DAT11234
+from TBYSMONEY m;
+
+insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, AUTOBH, ISBILL,
+    HJ1_KSZT, HJ1_JSZT, HJ1_INSSTAFIED, HJ1_COND_F, HJ1_INSNAMFIED, HJ1_INSGHFIED, HJ1_INSDATFIED, HJ1_PIC, HJ1_PIC_F,
+    HJ2_KSZT, HJ2_JSZT, HJ2_INSSTAFIED, HJ2_COND_F, HJ2_INSNAMFIED, HJ2_INSGHFIED, HJ2_INSDATFIED, HJ2_PIC, HJ2_PIC_F,
+    HJ3_KSZT, HJ3_JSZT, HJ3_INSSTAFIED, HJ3_COND_F, HJ3_INSNAMFIED, HJ3_INSGHFIED, HJ3_INSDATFIED, HJ3_PIC, HJ3_PIC_F)
+values ('250101', N'借款单', 'LoanAdvanceForm', 'TBYSJK', 'TBYSJK', 'SYSBH', 'SYSBH', 'TBYSJK', 'BH', 'NAM', 'NR', ' order by SYSBH', '1', 'F',
+    N'未审核', N'已审核', 'SHZT', N'isnull(QRZT,N'''')<>N''已确认''', 'SHNAM', 'SHGH', 'SHDAT', 'SHPIC', 'SHPIC_F',
+    N'未确认', N'已确认', 'QRZT', N'SHZT=N''已审核'' and isnull(LDZT,N'''')<>N''已批准''', 'QRNAM', 'QRGH', 'QRDAT', 'QRPIC', 'QRPIC_F',
+    N'未批准', N'已批准', 'LDZT', N'QRZT=N''已确认''', 'LDNAM', 'LDGH', 'LDDAT', 'LDPIC', 'LDPIC_F');

@@ -9,8 +9,10 @@ Imports Npgsql
 Namespace Global.System.Data.OleDb
 
     Public Enum OleDbType
+        [Integer] = 3
         Currency = 6
         BigInt = 20
+        VarWChar = 202
     End Enum
 
     Public Class OleDbConnection
@@ -103,7 +105,6 @@ Namespace Global.System.Data.OleDb
             Dim v As Object = If(Value Is Nothing, DBNull.Value, Value)
             Dim p As New NpgsqlParameter(name, NpgsqlTypes.NpgsqlDbType.Unknown)
             If v Is DBNull.Value OrElse TypeOf v Is String Then
-                If TypeOf v Is String AndAlso CStr(v) = "" AndAlso OleDbType <> 0 Then v = DBNull.Value
                 p.Value = v
                 Return p
             End If
@@ -210,7 +211,7 @@ Namespace Global.System.Data.OleDb
         Public Overrides Property CommandTimeout As Integer = 30
         Public Overrides Property CommandType As CommandType = CommandType.Text
         Public Overrides Property DesignTimeVisible As Boolean
-        Public Overrides Property UpdatedRowSource As UpdateRowSource
+        Public Overrides Property UpdatedRowSource As UpdateRowSource = UpdateRowSource.Both
         Public Shadows Property Connection As OleDbConnection
         Protected Overrides Property DbTransaction As DbTransaction
 

@@ -110,5 +110,68 @@ Namespace Global.MicoLibrary
                 objRead.Close()
             End Try
         End Sub
+        ''' <summary>
+        ''' Runs a step's procedure (a PostgreSQL function of the record number and the bill number)
+        ''' and returns its message; with none named, the plain confirmation.
+        ''' </summary>
+        Public Function ExeCheck(ByVal strProc As String, ByVal strSysbh As String, ByVal strBillNo As String) As String
+            If strProc.Trim = "" Then Return "处理完成！"
+            Dim objComm As New OleDbCommand("select " & strProc & "(?,?)", pubConn)
+            objComm.Parameters.AddWithValue("sysbh", Val(strSysbh))
+            objComm.Parameters.AddWithValue("billno", strBillNo)
+            Dim strMsg As String = readValue(objComm.ExecuteScalar(), "")
+            Return returnStr(strMsg = "", "处理完成！", strMsg)
+        End Function
+
+        ''' <summary>
+        ''' A middle click transposes the grid (rows become columns) and back, unless pubStrTmp1 is "NoTrant".
+        ''' </summary>
+        Public Sub dgvMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+            If e.Button <> MouseButtons.Middle Or pubStrTmp1 = "NoTrant" Then Exit Sub
+            Dim grid As DataGridView = CType(sender, DataGridView)
+            If TypeOf grid.Tag Is Object() Then
+                Dim saved As Object() = CType(grid.Tag, Object())
+                grid.Tag = saved(1)
+                grid.DataSource = saved(0)
+                Exit Sub
+            End If
+            Dim tbl As New DataTable
+            tbl.Columns.Add("项目")
+            For i As Integer = 0 To grid.Rows.Count - 1
+                tbl.Columns.Add((i + 1).ToString)
+            Next
+            For Each col As DataGridViewColumn In grid.Columns
+                If Not col.Visible Then Continue For
+                Dim drw As DataRow = tbl.Rows.Add(col.HeaderText)
+                For i As Integer = 0 To grid.Rows.Count - 1
+                    drw(i + 1) = grid.Rows(i).Cells(col.Index).FormattedValue
+                Next
+            Next
+            grid.Tag = New Object() {grid.DataSource, grid.Tag}
+            grid.DataSource = tbl
+        End Sub
+
+        ''' <summary>
+        ''' Shows in pic the picture stored in strTab.strPicFld of the row whose strKeyFld is strKey.
+        ''' </summary>
+        Public Sub showPicout(ByVal pic As PictureBox, ByVal strTab As String, ByVal strPicFld As String, ByVal strKeyFld As String, ByVal strKey As String)
+            Dim objComm As New OleDbCommand("select " & strPicFld & " from " & strTab & " where " & strKeyFld & "=?", pubConn)
+            objComm.Parameters.AddWithValue("key", strKey)
+            Dim bytes As Byte() = TryCast(objComm.ExecuteScalar(), Byte())
+            If bytes Is Nothing Then pic.Image = Nothing Else pic.Image = Image.FromStream(New IO.MemoryStream(bytes))
+        End Sub
+
+        ''' <summary>
+        ''' Empties the input controls inside conTmp (none when it is Nothing).
+        ''' </summary>
+        Public Sub ClearControl(ByVal conTmp As Control)
+            If conTmp Is Nothing Then Exit Sub
+            For Each ctl As Control In conTmp.Controls
+                If TypeOf ctl Is TextBox Or TypeOf ctl Is ComboBox Then ctl.Text = ""
+                If TypeOf ctl Is CheckBox Then CType(ctl, CheckBox).Checked = False
+                If TypeOf ctl Is PictureBox Then CType(ctl, PictureBox).Image = Nothing
+                ClearControl(ctl)
+            Next
+        End Sub
     End Module
 End Namespace

@@ -3,11 +3,57 @@ Imports MicoLibrary.sysUtils
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Starts the program's main window, which opens pubConn on the test database (App.config).
 Friend Module TestDb
+    ''' <summary>
+    ''' Starts the program's main window, which opens pubConn on the test database (App.config).
+    ''' </summary>
     Friend Sub Open()
         If pubConn Is Nothing OrElse pubConn.State <> ConnectionState.Open Then
             MYERP.My.MyProject.Forms.ufrmMain.Show()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens a module from the main window's menu, as the user does, and returns its window.
+    ''' </summary>
+    Friend Function OpenModule(ByVal strBH As String) As Form
+        Dim main As MYERP.ufrmMain = MYERP.My.MyProject.Forms.ufrmMain
+        main.Show()
+        For Each frm As Form In main.MdiChildren
+            frm.Close()
+        Next
+        main.mnuModules.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Tag = strBH).PerformClick()
+        Application.DoEvents()
+        Return main.ActiveMdiChild
+    End Function
+
+    ''' <summary>
+    ''' The dialogs answered by Answer, in order.
+    ''' </summary>
+    Friend Seen As New List(Of Form)
+
+    ''' <summary>
+    ''' Answers the next modal dialogs (message boxes too) with these results, one each.
+    ''' </summary>
+    Friend Sub Answer(ByVal ParamArray results As DialogResult())
+        Dim queue As New Queue(Of DialogResult)(results)
+        Dim tmr As New Timer With {.Interval = 100}
+        Seen.Clear()
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not Seen.Contains(f))
+                                 If dlg Is Nothing Then Return
+                                 Seen.Add(dlg)
+                                 dlg.DialogResult = queue.Dequeue()
+                                 If queue.Count = 0 Then tmr.Stop()
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Runs a statement on the test database.
+    ''' </summary>
+    Friend Sub Exec(ByVal strSQL As String)
+        Open()
+        ExecSQL(strSQL, False)
     End Sub
 End Module
