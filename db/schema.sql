@@ -1,6 +1,9 @@
 -- MYERP database for PostgreSQL 15: what the program's SQL Server dialect needs, its tables and
 -- views, and the rows it needs to run. Loaded into an empty database by run.sh.
 
+-- The reports' views are small queries that JIT compilation only slows down.
+do $$ begin execute 'alter database ' || quote_ident(current_database()) || ' set jit = off'; end $$;
+
 -- SQL Server's isnull(a,b) and + on text.
 create function isnull(anycompatible, anycompatible) returns anycompatible
     language sql immutable as 'select coalesce($1, $2)';
@@ -37,15 +40,18 @@ create table tbsysevent (
     empnam varchar(50), eventstr varchar(500), sysbh bigint, myadvice varchar(500)
 );
 
-create table departments (SYSID bigint primary key, PREID bigint default 0, DEPNO varchar(20), DEPNAM varchar(100), 部門級別 integer);
+-- Departments and employees are the budget objects; they share one id sequence.
+create sequence tbobj_seq;
+create table departments (SYSID bigint primary key default nextval('tbobj_seq'), PREID bigint default 0, DEPNO varchar(20), DEPNAM varchar(100), 部門級別 integer);
 -- TRANT 1: the employee may transpose lists and see every department.
-create table employees (SYSID serial primary key, EMPNO varchar(20) unique, EMPNAM varchar(50), DEPID bigint, TRANT varchar(1));
+create table employees (SYSID bigint primary key default nextval('tbobj_seq'), EMPNO varchar(20) unique, EMPNAM varchar(50), DEPID bigint, TRANT varchar(1));
 
 insert into tbsysmod (BH, MODNAM, FRMNAM) values ('0', N'空白窗口', 'ufrmBlank');
-insert into tbcwparam (namstr, valstr) values ('ysnownian', '2026'), ('ysnowyue', '12');
-insert into tbsystyp (kind, val) values (N'公司名称', N'示例公司'), (N'公司地址', N'示例地址');
-insert into departments (SYSID, PREID, DEPNO, DEPNAM, 部門級別) values (1, 0, 'D01', N'财务部', 1);
-insert into employees (EMPNO, EMPNAM, DEPID, TRANT) values ('A001', N'管理员', 1, '1');
+insert into tbcwparam (namstr, valstr, valnum) values ('ysnownian', '2026', 2026), ('ysnowyue', '12', 12);
+insert into tbsystyp (kind, val, memo) values (N'公司名称', N'示例公司', null), (N'公司地址', N'示例地址', null),
+    (N'预算账期', N'月度预算', 'Y'), (N'预算账期', N'季度预算', 'J'), (N'预算账期', N'年度预算', 'N');
+insert into departments (PREID, DEPNO, DEPNAM, 部門級別) values (0, 'D01', N'财务部', 1);
+insert into employees (EMPNO, EMPNAM, DEPID, TRANT) select 'A001', N'管理员', SYSID, '1' from departments where DEPNO = 'D01';
 
 -- The key of the row an insert just added, as SQL Server's scope_identity().
 create function scope_identity() returns bigint language sql as 'select lastval()';
@@ -88,3 +94,142 @@ values ('250101', N'借款单', 'LoanAdvanceForm', 'TBYSJK', 'TBYSJK', 'SYSBH', 
     N'未审核', N'已审核', 'SHZT', N'isnull(QRZT,N'''')<>N''已确认''', 'SHNAM', 'SHGH', 'SHDAT', 'SHPIC', 'SHPIC_F',
     N'未确认', N'已确认', 'QRZT', N'SHZT=N''已审核'' and isnull(LDZT,N'''')<>N''已批准''', 'QRNAM', 'QRGH', 'QRDAT', 'QRPIC', 'QRPIC_F',
     N'未批准', N'已批准', 'LDZT', N'QRZT=N''已确认''', 'LDNAM', 'LDGH', 'LDDAT', 'LDPIC', 'LDPIC_F');
+
+-- Budget subjects (预算科目) by kind, in a tree (EXP3: the parent subject, 0 at the top);
+-- DAT01-DAT06 their opening figures, DAT02/DAT04 of a leaf the total of its budget items.
+create table tbyskind (SYSID serial primary key, PREID bigint default 0, TYPBH varchar(20), TYPNAM varchar(100));
+create table tbyssyskm (
+    SYSBH bigserial primary key, YER varchar(4), KMBH varchar(20), KMMC varchar(100), EASYCODE varchar(20),
+    MEMO varchar(200), TYPID bigint, EXP3 bigint default 0, JDBH smallint default 0, ISQMTH smallint default 0,
+    DAT01 numeric(18, 2) default 0, DAT02 numeric(18, 2) default 0, DAT03 numeric(18, 2) default 0,
+    DAT04 numeric(18, 2) default 0, DAT05 numeric(18, 2) default 0, DAT06 numeric(18, 2) default 0,
+    SHJG smallint default 0, SHZT varchar(20), SHGH varchar(20), SHNAM varchar(50), SHDAT varchar(30)
+);
+alter sequence tbyssyskm_SYSBH_seq restart with 2;
+-- Budget items: a subject's budget (DAT02) for an object (DAT07N: a department or employee,
+-- KMBH/KMMC its code and name) in a period DWRATE (YYYYMM month HSWB Y, YYYYQ quarter J, YYYY year).
+create table tbyssysxm (
+    SYSBH bigserial primary key, YER varchar(4), DWRATE varchar(6), HSWB varchar(1), EXP3 bigint, EXP2 varchar(100),
+    DAT07N bigint, KMBH varchar(20), KMMC varchar(100), ISQMTH smallint default 0,
+    DAT01 numeric(18, 2) default 0, DAT02 numeric(18, 2) default 0, DAT03 numeric(18, 2) default 0,
+    DAT04 numeric(18, 2) default 0, DAT05 numeric(18, 2) default 0, DAT06 numeric(18, 2) default 0,
+    DAT34 numeric(18, 2) default 0, DAT35 numeric(18, 2) default 0, DAT36 numeric(18, 2) default 0,
+    SHJG smallint default 0, SHZT varchar(20), SHGH varchar(20), SHNAM varchar(50), SHDAT varchar(30)
+);
+alter sequence tbyssysxm_SYSBH_seq restart with 2;
+-- Budget items carried forward from earlier years.
+create table tbyssysxmjz (like tbyssysxm including defaults);
+-- The opening line of the detail ledger, rebuilt for each query.
+create table TBYSSYSXMTMP (
+    isqmth integer, DWRATE varchar(30), PZRQ varchar(20), PZNO varchar(30), ZY varchar(100), SYSBH bigint,
+    DAT07N bigint, EXP3 bigint, EXP2 varchar(100), KMMC varchar(100), JFE numeric(18, 2), DFE numeric(18, 2), YE numeric(18, 2)
+);
+
+-- Vouchers: expense claims (PZZ Z) and budget adjustments (PZZ S), signed 审核 SH, 复核 FH, 过账 GZ.
+create table tbyssyspz (
+    SYSBH bigserial primary key, BILLNO varchar(20), PZRQ varchar(10), YWRQ varchar(10), YER varchar(4), YUE varchar(2),
+    PZZ varchar(1), PZXH integer, FJS integer default 0, EMPNO varchar(20), EMPNAM varchar(50), ZY varchar(200),
+    JFE numeric(18, 2) default 0, XX numeric(18, 2) default 0, DX varchar(100), EXP01 numeric(18, 2) default 0,
+    ZDRGH varchar(20), ZDRNAM varchar(50), ZDRDAT varchar(30),
+    SHZT varchar(20), SHGH varchar(20), SHNAM varchar(50), SHDAT varchar(30), SHPIC integer, SHPIC_F varchar(20),
+    FHZT varchar(20), FHGH varchar(20), FHNAM varchar(50), FHDAT varchar(30), FHPIC integer, FHPIC_F varchar(20),
+    GZZT varchar(20), GZGH varchar(20), GZNAM varchar(50), GZDAT varchar(30), GZPIC integer, GZPIC_F varchar(20)
+);
+alter sequence tbyssyspz_SYSBH_seq restart with 2;
+-- Voucher lines: the budget subject (KMID; KMID1 the other subject of an adjustment), the budget
+-- object (BMID department, EMPID person) and the amount (JF debit, DF credit).
+create table tbyssyspzmx (
+    SYSBH bigserial primary key, PZID bigint, KMID bigint default 0, KMBH varchar(20), KMMC varchar(100),
+    KMID1 bigint default 0, KMBH1 varchar(20), KMMC1 varchar(100), KHID bigint default 0, KHID1 bigint default 0,
+    BMID bigint default 0, BMBH varchar(20), BMMC varchar(100), EMPID bigint default 0, EMPNO varchar(20), EMPNAM varchar(50),
+    GSID bigint default 0, GSBH varchar(20), GSMC varchar(100), CKID bigint default 0, CKBH varchar(20), CKMC varchar(100),
+    WLID bigint default 0, WLNO varchar(20), WLNAM varchar(100), DW varchar(20), SL numeric(18, 4) default 0,
+    DJ numeric(18, 4) default 0, BBMC varchar(20), HL numeric(18, 4) default 1, BBJE numeric(18, 2) default 0,
+    JF numeric(18, 2) default 0, DF numeric(18, 2) default 0, ZY varchar(200), MEMO varchar(200), JSH varchar(50),
+    JSFS varchar(50), JBR varchar(50), YSJE numeric(18, 2) default 0
+);
+alter sequence tbyssyspzmx_SYSBH_seq restart with 2;
+
+-- Whether a voucher of year yer, month yue falls in budget period dwrate.
+create function pz_in_period(yer varchar, yue varchar, dwrate varchar) returns boolean language sql immutable as $$
+    select case length(dwrate)
+        when 6 then yer || lpad(yue, 2, '0') = dwrate
+        when 5 then yer = left(dwrate, 4) and (cast(yue as integer) + 2) / 3 = cast(right(dwrate, 1) as integer)
+        else yer = left(dwrate, 4) end $$;
+
+-- The budget objects: departments (部门预算) and employees (个体预算).
+create view vTbysdeptandemp as
+select d.SYSID empid, d.DEPNO empbh, d.DEPNAM empmc, N'部门预算' xz, d.SYSID bmid, d.DEPNO bmbh from departments d
+union all
+select e.SYSID, e.EMPNO, e.EMPNAM, N'个体预算', d.SYSID, d.DEPNO from employees e left join departments d on d.SYSID = e.DEPID;
+
+-- Each subject with its subtree (LEAF runs over the subject itself and all below it) and depth.
+create view vTbyssyskmtree as
+with recursive t(SYSBH, LEAF) as (
+    select SYSBH, SYSBH from tbyssyskm
+    union all
+    select s.EXP3, t.LEAF from t join tbyssyskm s on s.SYSBH = t.SYSBH where s.EXP3 <> 0),
+d(SYSBH, LEV) as (
+    select SYSBH, 0 from tbyssyskm where isnull(EXP3, 0) = 0
+    union all
+    select s.SYSBH, d.LEV + 1 from d join tbyssyskm s on s.EXP3 = d.SYSBH)
+select t.SYSBH, t.LEAF, d.LEV from t join d on d.SYSBH = t.SYSBH;
+
+-- What the vouchers used of each subject's budget: JF - DF of their lines, by year and month;
+-- GZ 1 when the voucher is posted (过账).
+create view vTbyspzused as
+select m.KMID, p.YER, p.YUE, case when p.GZZT = N'已过账' then 1 else 0 end GZ, m.JF - m.DF USED
+from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID;
+
+-- 预算科目余额总表: each subject with its opening figures (DAT01-DAT06), what its subtree used
+-- (DAT11), the remainder (DAT12), unposted and posted use (DAT13, DAT14 = WGZJE and posted), the
+-- items' budget (DAT15) and its remainder (DAT16), use by quarter (DAT81-DAT84) and half year
+-- (DAT85, DAT86), and the rates of use, remainder and unposted use (DAT91-DAT93, in %).
+create view vTbyssyskmye as
+with y as (
+    select s.YER, s.TYPID, k.TYPBH, k.TYPNAM, s.SYSBH, s.EXP3 PSYSBH, s.KMBH, s.KMMC, s.EASYCODE, s.JDBH, s.SHJG,
+        s.DAT01, s.DAT02, s.DAT03, s.DAT04, s.DAT05, s.DAT06, lv.LEV TMP5,
+        coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER), 0) DAT11,
+        coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and u.GZ = 0), 0) DAT13,
+        coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and u.GZ = 1), 0) DAT14,
+        coalesce((select sum(i.DAT02) from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 where t.SYSBH = s.SYSBH and i.YER = s.YER), 0) DAT15,
+        coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 1 and 3), 0) DAT81,
+        coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 4 and 6), 0) DAT82,
+        coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 7 and 9), 0) DAT83,
+        coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 10 and 12), 0) DAT84
+    from tbyssyskm s left join tbyskind k on k.SYSID = s.TYPID
+        left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH)
+select y.*, y.DAT02 + y.DAT05 - y.DAT11 DAT12, y.DAT15 - y.DAT11 DAT16, y.DAT81 + y.DAT82 DAT85, y.DAT83 + y.DAT84 DAT86, y.DAT13 WGZJE,
+    case when y.DAT02 <> 0 then round(y.DAT11 * 100 / y.DAT02, 2) else 0 end DAT91,
+    case when y.DAT02 <> 0 then round((y.DAT02 + y.DAT05 - y.DAT11) * 100 / y.DAT02, 2) else 0 end DAT92,
+    case when y.DAT02 <> 0 then round(y.DAT13 * 100 / y.DAT02, 2) else 0 end DAT93
+from y;
+
+-- What the balance report's search looks in: the subjects with the periods of their items.
+create view vTbyssyskmxm as
+select m.SYSBH, m.KMBH, m.KMMC, m.EASYCODE, m.TYPID, m.TMP5, m.DAT02, i.DWRATE, i.HSWB
+from vTbyssyskmye m left join (
+    select distinct t.SYSBH, i.DWRATE, i.HSWB from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3) i on i.SYSBH = m.SYSBH;
+
+-- 预算科目明细跟踪表: the opening line of TBYSSYSXMTMP (EXP3 the subject, DAT07N the object, -2
+-- where none was chosen), then the voucher lines of that subject and object in its period, each
+-- with the balance left after it.
+create view vTbysledger as
+select k.TYPBH, k.TYPNAM, s.KMBH, t.KMMC, t.isqmth, t.DWRATE, t.PZRQ, t.PZNO, t.ZY, t.SYSBH, t.DAT07N, t.EXP3, t.EXP2, t.JFE, t.DFE, t.YE
+from TBYSSYSXMTMP t left join tbyssyskm s on s.SYSBH = t.EXP3 left join tbyskind k on k.SYSID = s.TYPID
+union all
+select k.TYPBH, k.TYPNAM, m.KMBH, m.KMMC, t.isqmth, t.DWRATE, p.PZRQ, p.PZZ || '-' || p.PZXH, m.ZY, m.SYSBH, t.DAT07N, t.EXP3, t.EXP2, m.JF, m.DF,
+    t.YE - sum(m.JF - m.DF) over (order by p.PZRQ, m.SYSBH)
+from TBYSSYSXMTMP t join tbyssyspzmx m on (t.EXP3 = -2 or m.KMID = t.EXP3) and (t.DAT07N = -2 or t.DAT07N in (m.BMID, m.EMPID))
+    join tbyssyspz p on p.SYSBH = m.PZID and pz_in_period(p.YER, p.YUE, t.DWRATE)
+    left join tbyssyskm s on s.SYSBH = m.KMID left join tbyskind k on k.SYSID = s.TYPID;
+
+insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, MASTDAT, ISBILL) values
+    ('250040', N'预算科目余额总表', 'BudgetAccountBalanceForm', 'vTbyssyskmye', 'vTbyssyskmye', 'SYSBH', 'SYSBH', 'vTbyssyskmxm', 'KMBH', 'KMMC', 'EASYCODE', ' order by YER, TYPBH, KMBH', 'DWRATE', 'F'),
+    ('250050', N'预算科目明细跟踪表', 'BudgetDetailForm', 'vTbysledger', 'vTbysledger', 'SYSBH', 'SYSBH', 'vTbysledger', 'ZY', 'PZNO', '', ' order by PZRQ, SYSBH', '', 'F');
+
+-- The trees (ReadNode, ReadChild): SYSBH the node, PREID its parent, BH its code, MC its name.
+create view vdepartments as select SYSID SYSBH, PREID, DEPNO BH, DEPNAM MC from departments;
+create view vtbyskind as select SYSID SYSBH, PREID, TYPBH BH, TYPNAM MC from tbyskind;
+-- The subjects under their kinds.
+create view vtbyskind_ as select SYSBH, TYPID PREID, KMBH BH, KMMC MC from tbyssyskm;

@@ -220,17 +220,10 @@ Partial Public Class ufrmFindOne
     ''' The report to print: with two formats the user picks one, else the first.
     ''' </summary>
     Friend Overridable Function oPrtData(Optional ByVal intStart As Integer = 10) As Boolean
-        If edtForm.repNam1 <> "" Then edtForm.PrintRepName = edtForm.repNam1
         pubShareHash("prtp1") = readValue(getFieldValue("tbsystyp", "val", " where kind=N'公司名称'"), ShowTyp)
         pubShareHash("prtp2") = pubEmpNam
         pubShareHash("prtp3") = ""
-        If edtForm.repNam1 <> "" And edtForm.repNam2 <> "" Then
-            Select Case MessageBox.Show(readValue("是: " & edtForm.repfileNam1 & vbCrLf & "否: " & edtForm.repfileNam2, ShowTyp), readValue("选择打印格式", ShowTyp), MessageBoxButtons.YesNoCancel)
-                Case DialogResult.No : edtForm.PrintRepName = edtForm.repNam2
-                Case DialogResult.Cancel : edtForm.PrintRepName = "" : Return False
-            End Select
-        End If
-        Return True
+        Return edtForm.ChooseRep()
     End Function
 
     ''' <summary>
@@ -347,6 +340,20 @@ Partial Public Class ufrmFindOne
 
     Partial Public Class TFrmEdit
         Friend Lastwhe As String = ""
+
+        ''' <summary>
+        ''' The report to print into PrintRepName: with two formats the user picks one, else the first.
+        ''' </summary>
+        Friend Function ChooseRep() As Boolean
+            If repNam1 <> "" Then PrintRepName = repNam1
+            If repNam1 <> "" And repNam2 <> "" Then
+                Select Case MessageBox.Show(readValue("是: " & repfileNam1 & vbCrLf & "否: " & repfileNam2, ShowTyp), readValue("选择打印格式", ShowTyp), MessageBoxButtons.YesNoCancel)
+                    Case DialogResult.No : PrintRepName = repNam2
+                    Case DialogResult.Cancel : PrintRepName = "" : Return False
+                End Select
+            End If
+            Return True
+        End Function
 
         ''' <summary>
         ''' The next bill number of the active form: yyyyMM and an intLen-digit serial after the

@@ -17,20 +17,21 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
         Inherits DbConnection
-        Friend Inner As NpgsqlConnection
+        Friend Inner As New NpgsqlConnection()
         Friend OpenReader As OleDbDataReader
+        Private connStr As String = ""
 
         Public Sub New()
-            Inner = New NpgsqlConnection()
         End Sub
         Public Sub New(ByVal connectionString As String)
-            Inner = New NpgsqlConnection(connectionString)
+            Me.ConnectionString = connectionString
         End Sub
         Public Overrides Property ConnectionString As String
             Get
-                Return Inner.ConnectionString
+                Return connStr
             End Get
             Set(ByVal value As String)
+                connStr = value
                 Inner.ConnectionString = value
             End Set
         End Property
@@ -369,8 +370,17 @@ Namespace Global.System.Data.OleDb
         Public Overrides Function GetOrdinal(ByVal name As String) As Integer
             Return inner.GetOrdinal(name)
         End Function
+        ' The columns' names and types (Npgsql's own schema table asks the server about every column).
         Public Overrides Function GetSchemaTable() As DataTable
-            Return inner.GetSchemaTable()
+            Dim tbl As New DataTable("SchemaTable")
+            tbl.Columns.Add("ColumnName", GetType(String))
+            tbl.Columns.Add("ColumnOrdinal", GetType(Integer))
+            tbl.Columns.Add("DataType", GetType(Type))
+            tbl.Columns.Add("AllowDBNull", GetType(Boolean))
+            For i As Integer = 0 To FieldCount - 1
+                tbl.Rows.Add(GetName(i), i, GetFieldType(i), True)
+            Next
+            Return tbl
         End Function
         Public Overrides Sub Close()
             inner.Close()

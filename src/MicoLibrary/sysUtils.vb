@@ -173,5 +173,55 @@ Namespace Global.MicoLibrary
                 ClearControl(ctl)
             Next
         End Sub
+        ''' <summary>
+        ''' Adds the nodes of strView whose parent is intPreid (and that strWhe keeps) to nodes: text
+        ''' "[code]name", tag the node's number.
+        ''' </summary>
+        Public Sub ReadNode(ByVal nodes As TreeNodeCollection, ByVal intPreid As Long, ByVal strView As String, ByVal strWhe As String)
+            Dim objComm As New OleDbCommand("select SYSBH,BH,MC from " & strView & " where PREID=?" & returnStr(strWhe.Trim = "", "", " and (" & strWhe & ")") & " order by BH", pubConn)
+            objComm.Parameters.AddWithValue("preid", intPreid)
+            Dim objRead As OleDbDataReader = objComm.ExecuteReader()
+            Try
+                Do While objRead.Read
+                    nodes.Add(FormatNode(objRead)).Tag = readValue(objRead.GetValue(0), "")
+                Loop
+            Finally
+                objRead.Close()
+            End Try
+        End Sub
+
+        Private Function FormatNode(ByVal objRead As OleDbDataReader) As String
+            Return "[" & readValue(objRead.GetValue(1), ShowTyp).Trim & "]" & readValue(objRead.GetValue(2), ShowTyp).Trim
+        End Function
+
+        ''' <summary>
+        ''' With intID 0, the children of strView under every node of nodes, all the way down; else those
+        ''' under the node of nodes whose number is intID.
+        ''' </summary>
+        Public Sub ReadChild(ByVal nodes As TreeNodeCollection, ByVal intID As Long, ByVal strView As String)
+            For Each node As TreeNode In nodes
+                If intID = 0 Then
+                    ReadNode(node.Nodes, Val(ParseBH(node.Tag, True)), strView, "")
+                    ReadChild(node.Nodes, 0, strView)
+                ElseIf Val(ParseBH(node.Tag, True)) = intID Then
+                    ReadNode(node.Nodes, intID, strView, "")
+                End If
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' A node's number from its tag (blIDPart), else the tag itself.
+        ''' </summary>
+        Public Function ParseBH(ByVal objTag As Object, ByVal blIDPart As Boolean) As String
+            If Not blIDPart Then Return readValue(objTag, "")
+            Return CLng(Val(readValue(objTag, ""))).ToString
+        End Function
+
+        ''' <summary>
+        ''' A LIKE literal that finds strValue anywhere: N'%value%'.
+        ''' </summary>
+        Public Function FormatLike(ByVal strValue As String, Optional ByVal intTyp As Integer = 3) As String
+            Return "N" & AddYh("%" & strValue & "%", intTyp)
+        End Function
     End Module
 End Namespace

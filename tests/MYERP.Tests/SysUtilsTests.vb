@@ -10,7 +10,7 @@ Public Class SysUtilsTests
     Public Sub GetFieldValueAddsTheSpaceAndGivesEmptyForNoRowOrNull()
         Assert.Equal("2026", getFieldValue("tbcwparam", "valstr", "where namstr='ysnownian'"))
         Assert.Equal("", getFieldValue("tbcwparam", "valstr", " where namstr='none'"))
-        Assert.Equal("", getFieldValue("tbcwparam", "valnum", " where namstr='ysnownian'"))
+        Assert.Equal("", getFieldValue("tbsystyp", "memo", " where kind=N'公司名称'"))
         Assert.Equal("", readValue(DBNull.Value, ShowTyp))
     End Sub
 
@@ -35,10 +35,10 @@ Public Class SysUtilsTests
     <Fact>
     Public Sub GetFieldValuesFillsTheHashByAliasOrTheList()
         pubTempHash1("stale") = 1
-        Assert.True(getFieldValues("tbcwparam", "isnull(valnum,0) E4,valstr DAT11234", " where namstr='ysnownian'", False, pubTempHash1, Nothing))
+        Assert.True(getFieldValues("tbsystyp", "isnull(sysid*0,0) E4,val DAT11234", " where kind=N'公司名称'", False, pubTempHash1, Nothing))
         Assert.Equal(2, pubTempHash1.Count)
-        Assert.Equal(0D, pubTempHash1("E4"))
-        Assert.Equal("2026", pubTempHash1("DAT11234"))
+        Assert.Equal(0, pubTempHash1("E4"))
+        Assert.Equal("示例公司", pubTempHash1("DAT11234"))
         Dim cmb As New ComboBox
         cmb.Items.Add("old")
         getFieldValues("tbsystyp", "val", "where kind=N'公司名称'", True, pubTempHash2, cmb)

@@ -50,6 +50,29 @@ Friend Module TestDb
     End Sub
 
     ''' <summary>
+    ''' The text of a message box that Answer answered.
+    ''' </summary>
+    Friend Function MessageText(ByVal dlg As Form) As String
+        Return dlg.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dlg)
+    End Function
+
+    ''' <summary>
+    ''' Chooses, in the next picker, the row whose column strColumn holds strValue.
+    ''' </summary>
+    Friend Sub Pick(ByVal strColumn As String, ByVal strValue As String)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As MYERP.ufrmShowtip = Application.OpenForms.OfType(Of MYERP.ufrmShowtip).LastOrDefault(Function(f) f.Modal)
+                                 If dlg Is Nothing Then Return
+                                 tmr.Stop()
+                                 dlg.dgvList.ClearSelection()
+                                 dlg.dgvList.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(strColumn).Value.ToString = strValue).Selected = True
+                                 dlg.btnOK.PerformClick()
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>
     ''' Runs a statement on the test database.
     ''' </summary>
     Friend Sub Exec(ByVal strSQL As String)
