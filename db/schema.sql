@@ -47,7 +47,8 @@ create table departments (SYSID bigint primary key default nextval('tbobj_seq'),
 create table employees (SYSID bigint primary key default nextval('tbobj_seq'), EMPNO varchar(20) unique, EMPNAM varchar(50), DEPID bigint, TRANT varchar(1));
 
 insert into tbsysmod (BH, MODNAM, FRMNAM) values ('0', N'空白窗口', 'ufrmBlank');
-insert into tbcwparam (namstr, valstr, valnum) values ('ysnownian', '2026', 2026), ('ysnowyue', '12', 12);
+-- ysysegl 1: budgets are published department by department.
+insert into tbcwparam (namstr, valstr, valnum) values ('ysnownian', '2026', 2026), ('ysnowyue', '12', 12), ('ysysegl', '0', 0);
 insert into tbsystyp (kind, val, memo) values (N'公司名称', N'示例公司', null), (N'公司地址', N'示例地址', null),
     (N'预算账期', N'月度预算', 'Y'), (N'预算账期', N'季度预算', 'J'), (N'预算账期', N'年度预算', 'N');
 insert into departments (PREID, DEPNO, DEPNAM, 部門級別) values (0, 'D01', N'财务部', 1);
@@ -113,7 +114,7 @@ create table tbyssysxm (
     DAT07N bigint, KMBH varchar(20), KMMC varchar(100), ISQMTH smallint default 0,
     DAT01 numeric(18, 2) default 0, DAT02 numeric(18, 2) default 0, DAT03 numeric(18, 2) default 0,
     DAT04 numeric(18, 2) default 0, DAT05 numeric(18, 2) default 0, DAT06 numeric(18, 2) default 0,
-    DAT34 numeric(18, 2) default 0, DAT35 numeric(18, 2) default 0, DAT36 numeric(18, 2) default 0,
+    DAT34 numeric(18, 2) default 0, DAT35 numeric(18, 2) default 0, DAT36 numeric(18, 2) default 0, ISXJKM smallint default 0,
     SHJG smallint default 0, SHZT varchar(20), SHGH varchar(20), SHNAM varchar(50), SHDAT varchar(30)
 );
 alter sequence tbyssysxm_SYSBH_seq restart with 2;
@@ -233,3 +234,118 @@ create view vdepartments as select SYSID SYSBH, PREID, DEPNO BH, DEPNAM MC from 
 create view vtbyskind as select SYSID SYSBH, PREID, TYPBH BH, TYPNAM MC from tbyskind;
 -- The subjects under their kinds.
 create view vtbyskind_ as select SYSBH, TYPID PREID, KMBH BH, KMMC MC from tbyssyskm;
+
+-- Each department's ancestors (SYSID the ancestor, SUBID the department); on a department's own
+-- row (SYSID = SUBID) C1-C5 are its ancestors at levels 1-5. The fund summary rebuilds it when
+-- ISUP flags it out of date.
+create table tbysdept (
+    ITEMID serial primary key, SYSID bigint, SUBID bigint, LEV integer, ISUP smallint default 0, TMP integer,
+    C0 bigint, C1 bigint, C2 bigint, C3 bigint, C4 bigint, C5 bigint
+);
+create function tbysdept_outdated() returns trigger language plpgsql as $$
+    begin update tbysdept set ISUP = 1; return null; end $$;
+create trigger departments_changed after insert or update or delete on departments
+    for each statement execute function tbysdept_outdated();
+-- A department's ancestor at level n (the department itself at or above it; 0 at level 0).
+create function dept_at(bigint, integer) returns bigint language sql stable as $$
+    select case $2 when 0 then 0 when 1 then C1 when 2 then C2 when 3 then C3 when 4 then C4 else C5 end
+    from tbysdept where SYSID = $1 and SUBID = $1 limit 1 $$;
+
+-- The budget items with their department (BMID: the object itself, or the employee's) and the
+-- publishing state; what the adjustments added (DAT11: budget adjustment vouchers) and the claims
+-- used (DAT12: expense claim vouchers) of the item's subject and object in its period.
+create view vTbysxmx as
+select i.*, case when isnull(i.ISQMTH, 0) = 1 then i.DAT07N else e.DEPID end BMID,
+    coalesce((select sum(m.JF - m.DF) from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID
+        where p.PZZ = 'S' and m.KMID = i.EXP3 and i.DAT07N in (m.BMID, m.EMPID) and pz_in_period(p.YER, p.YUE, i.DWRATE)), 0) DAT11,
+    coalesce((select sum(m.JF - m.DF) from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID
+        where p.PZZ = 'Z' and m.KMID = i.EXP3 and i.DAT07N in (m.BMID, m.EMPID) and pz_in_period(p.YER, p.YUE, i.DWRATE)), 0) DAT12
+from tbyssysxm i left join employees e on e.SYSID = i.DAT07N;
+
+-- 预算编制 (module 250030): the items to enter and publish; TYPID the department for the tree.
+create view vTbyssysxmbz as
+select EXP2, KMMC, DAT01, DAT02, DAT34, DAT35, DAT36, DAT05, DAT11, DAT12, DAT03, DAT04, DAT06, SHJG, SHZT,
+    DWRATE, HSWB, KMBH, YER, SYSBH, EXP3, DAT07N, ISQMTH, BMID TYPID
+from vTbysxmx;
+
+-- 期初预算核对 (module 250031): each item by the kind of its object (BM department, RY person),
+-- COM01 the items' total of its subject and COM02 the subject's own budget.
+create view vTbyssysxmqc as
+select case when isnull(i.ISQMTH, 0) = 1 then 'BM' else 'RY' end TYPBH,
+    case when isnull(i.ISQMTH, 0) = 1 then N'部门' else N'人员' end TYPNAM,
+    i.KMMC EXP1, i.EXP2, coalesce((select sum(x.DAT02) from tbyssysxm x where x.EXP3 = i.EXP3 and x.YER = i.YER), 0) COM01,
+    coalesce(s.DAT02, 0) COM02, i.DAT01, i.DAT02, i.DAT03, i.DAT04, i.DAT05, i.DAT06, i.DAT34, i.DAT35, i.DAT36,
+    i.SHJG, i.DWRATE, i.KMBH, i.YER, i.SYSBH, i.EXP3, i.DAT07N
+from tbyssysxm i left join tbyssyskm s on s.SYSBH = i.EXP3;
+
+-- The expense claim lines by department and month.
+create view vTbysclaim as
+select m.KMID, m.BMID, m.EMPID, p.YER, cast(p.YUE as integer) M, m.JF - m.DF AMT
+from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID where p.PZZ = 'Z';
+
+-- The items grouped at every department level LV: at level 0 by object, at level n by the
+-- object's department's ancestor at level n (G); M the first month of the item's period.
+create view vTbysmongrp as
+select l.LV, i.*, case when l.LV = 0 then i.DAT07N else dept_at(i.BMID, l.LV) end G,
+    case when length(i.DWRATE) = 6 then cast(right(i.DWRATE, 2) as integer)
+        when length(i.DWRATE) = 5 then cast(right(i.DWRATE, 1) as integer) * 3 - 2 else 1 end M,
+    cast(l.LV as varchar) || '-' || i.EXP3 || '-' || coalesce(case when l.LV = 0 then i.DAT07N else dept_at(i.BMID, l.LV) end, 0) || '-' || i.YER LVKEY
+from vTbysxmx i cross join generate_series(0, 5) l(LV);
+
+-- 各单位年度资金申请/实报一览: by subject and object (level 0) or department (levels 1-5) and
+-- year: the budget requested (x1) and the claims (x2) of each month M1-MC, of the year (MD) and
+-- what is left of it (ME1) and the rate claimed (ME2, %).
+create view vTbyssysmon_L as
+with g as (
+    select LV, EXP3, G, YER, LVKEY, min(SYSBH) SYSBH, max(HSWB) HSWB, max(ISQMTH) ISQMTH, max(EXP2) EXP2, max(KMBH) KMBH, max(KMMC) KMMC,
+        max(BMID) BMID, max(DAT07N) DAT07N,
+        sum(case when M = 1 then DAT02 else 0 end) M11, sum(case when M = 2 then DAT02 else 0 end) M21,
+        sum(case when M = 3 then DAT02 else 0 end) M31, sum(case when M = 4 then DAT02 else 0 end) M41,
+        sum(case when M = 5 then DAT02 else 0 end) M51, sum(case when M = 6 then DAT02 else 0 end) M61,
+        sum(case when M = 7 then DAT02 else 0 end) M71, sum(case when M = 8 then DAT02 else 0 end) M81,
+        sum(case when M = 9 then DAT02 else 0 end) M91, sum(case when M = 10 then DAT02 else 0 end) MA1,
+        sum(case when M = 11 then DAT02 else 0 end) MB1, sum(case when M = 12 then DAT02 else 0 end) MC1, sum(DAT02) DAT02
+    from vTbysmongrp group by LV, EXP3, G, YER, LVKEY),
+c as (
+    select g.LVKEY, c.M, sum(c.AMT) AMT from g join vTbysclaim c on c.KMID = g.EXP3 and c.YER = g.YER
+        and ((g.LV = 0 and g.G in (c.BMID, c.EMPID)) or (g.LV > 0 and dept_at(c.BMID, g.LV) = g.G))
+    group by g.LVKEY, c.M),
+t as (
+    select g.*, coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY), 0) MD2,
+        coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 1), 0) M12, coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 2), 0) M22,
+        coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 3), 0) M32, coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 4), 0) M42,
+        coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 5), 0) M52, coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 6), 0) M62,
+        coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 7), 0) M72, coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 8), 0) M82,
+        coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 9), 0) M92, coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 10), 0) MA2,
+        coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 11), 0) MB2, coalesce((select sum(AMT) from c where c.LVKEY = g.LVKEY and M = 12), 0) MC2
+    from g)
+select t.LV, t.LVKEY, d.DEPNAM EXP1, t.EXP2, s.TYPID, t.EXP3, t.SYSBH,
+    case when t.LV = 0 then t.DAT07N else t.G end DAT07N,
+    case when t.LV = 0 then t.KMBH else d.DEPNO end KMBH, case when t.LV = 0 then t.KMMC else d.DEPNAM end KMMC,
+    t.SYSBH XMID, t.EXP3 KMID, case when t.LV = 0 then t.DAT07N else t.G end DXID,
+    case when t.LV = 0 then t.BMID else t.G end BMID, case when t.LV = 0 then t.ISQMTH else 1 end ISQMTH,
+    s.MEMO, k.TYPBH, k.TYPNAM, dept_at(t.BMID, 1) PXID1, dept_at(t.BMID, 2) PXID2, dept_at(t.BMID, 3) PXID3,
+    dept_at(t.BMID, 4) PXID4, dept_at(t.BMID, 5) PXID5, coalesce(dp.部門級別, 0) TMP5, t.YER Y, t.HSWB,
+    t.M11, t.M12, t.M21, t.M22, t.M31, t.M32, t.M41, t.M42, t.M51, t.M52, t.M61, t.M62, t.M71, t.M72, t.M81, t.M82,
+    t.M91, t.M92, t.MA1, t.MA2, t.MB1, t.MB2, t.MC1, t.MC2, t.DAT02 MD1, t.MD2, t.DAT02 - t.MD2 ME1,
+    case when t.DAT02 <> 0 then round(t.MD2 * 100 / t.DAT02, 2) else 0 end ME2, t.DAT02
+from t left join tbyssyskm s on s.SYSBH = t.EXP3 left join tbyskind k on k.SYSID = s.TYPID
+    left join departments d on d.SYSID = case when t.LV = 0 then t.BMID else t.G end
+    left join departments dp on dp.SYSID = t.BMID;
+create view vTbyssysmon_X as select * from vTbyssysmon_L where LV = 0;
+create view vTbyssysmon_X1 as select * from vTbyssysmon_L where LV = 1;
+create view vTbyssysmon_X2 as select * from vTbyssysmon_L where LV = 2;
+create view vTbyssysmon_X3 as select * from vTbyssysmon_L where LV = 3;
+create view vTbyssysmon_X4 as select * from vTbyssysmon_L where LV = 4;
+create view vTbyssysmon_X5 as select * from vTbyssysmon_L where LV = 5;
+-- What the fund summary's search looks in: each item under its group key at every level.
+create view vTbyssysmon_S as select LVKEY, HSWB, ISQMTH, BMID, EXP3, YER Y, KMBH, KMMC, EXP2 from vTbysmongrp;
+
+insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, MASTDAT, ISBILL,
+    HJ1_KSZT, HJ1_JSZT, HJ1_INSSTAFIED) values
+    ('250030', N'预算编制', 'BudgetEntryForm', 'vTbyssysxmbz', 'vTbyssysxmbz', 'SYSBH', 'SYSBH', 'vTbyssysxmbz', 'EXP2', 'KMMC', 'KMBH', ' order by EXP2, KMMC, DWRATE', 'DWRATE', 'F',
+        N'撤消发布', N'预算发布', 'SHZT'),
+    ('250031', N'期初预算核对', 'BudgetEntryForm', 'vTbyssysxmqc', 'vTbyssysxmqc', 'SYSBH', 'SYSBH', 'vTbyssysxmqc', 'EXP1', 'EXP2', 'KMBH', ' order by TYPBH, EXP2, EXP1', '', 'F',
+        '', '', ''),
+    ('250060', N'各单位年度资金申请/实报一览', 'BudgetFundSummaryForm', 'vTbyssysmon_X', 'vTbyssysmon_X', 'LVKEY', 'LVKEY', 'vTbyssysmon_S', 'EXP2', 'KMMC', 'KMBH', ' order by EXP2, KMBH', 'Y', 'F',
+        '', '', '');

@@ -342,16 +342,26 @@ Partial Public Class ufrmFindOne
         Friend Lastwhe As String = ""
 
         ''' <summary>
-        ''' The report to print into PrintRepName: with two formats the user picks one, else the first.
+        ''' The report to print into PrintRepName: with several formats (repNam1-5) the user picks one
+        ''' from their titles (repfileNam1-5), else the only one.
         ''' </summary>
         Friend Function ChooseRep() As Boolean
-            If repNam1 <> "" Then PrintRepName = repNam1
-            If repNam1 <> "" And repNam2 <> "" Then
-                Select Case MessageBox.Show(readValue("是: " & repfileNam1 & vbCrLf & "否: " & repfileNam2, ShowTyp), readValue("选择打印格式", ShowTyp), MessageBoxButtons.YesNoCancel)
-                    Case DialogResult.No : PrintRepName = repNam2
-                    Case DialogResult.Cancel : PrintRepName = "" : Return False
-                End Select
+            Dim names As New List(Of String), lst As New ListBox With {.Dock = DockStyle.Fill}
+            For Each pair As String() In {New String() {repNam1, repfileNam1}, New String() {repNam2, repfileNam2}, New String() {repNam3, repfileNam3}, New String() {repNam4, repfileNam4}, New String() {repNam5, repfileNam5}}
+                If pair(0) <> "" Then names.Add(pair(0)) : lst.Items.Add(pair(1))
+            Next
+            If names.Count = 0 Then Return True
+            lst.SelectedIndex = 0
+            If names.Count > 1 Then
+                Dim dlg As New Form With {.Text = readValue("选择打印格式", ShowTyp), .Size = New Size(320, 200), .StartPosition = FormStartPosition.CenterParent}
+                Dim btn As New Button With {.Text = readValue("确定", ShowTyp), .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
+                dlg.Controls.Add(lst) : dlg.Controls.Add(btn) : dlg.AcceptButton = btn
+                If dlg.ShowDialog() <> DialogResult.OK Then
+                    PrintRepName = ""
+                    Return False
+                End If
             End If
+            PrintRepName = names(lst.SelectedIndex)
             Return True
         End Function
 

@@ -119,12 +119,13 @@ Public Class ufrmRepOne
     End Sub
 
     ''' <summary>
-    ''' Before the subclass's Load: the module's keys, oInitData, the adapter's commands on the
-    ''' connection and a first fill of the master table, bound to the grid.
+    ''' The module's keys before the subclass's Load; after it, oInitData, the adapter's commands on
+    ''' the connection and a first fill of the master table, bound to the grid before Shown.
     ''' </summary>
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         ModInit(readValue(Me.Tag, "").Trim, myhashTab)
         Me.Text = myhashTab("MODNAM")
+        MyBase.OnLoad(e)
         oInitData()
         For Each cmd As OleDbCommand In {edtForm.MainAdpt.SelectCommand, edtForm.MainAdpt.InsertCommand, edtForm.MainAdpt.UpdateCommand, edtForm.MainAdpt.DeleteCommand}
             If cmd IsNot Nothing Then cmd.Connection = pubConn
@@ -132,7 +133,6 @@ Public Class ufrmRepOne
         If Not edtForm.Mainds.Tables.Contains(myhashTab("MASTTAB")) Then edtForm.Mainds.Tables.Add(myhashTab("MASTTAB"))
         FindData(False)
         dgvView.DataSource = edtForm.Mainds.Tables(myhashTab("MASTTAB"))
-        MyBase.OnLoad(e)
     End Sub
 
     ''' <summary>
@@ -301,7 +301,8 @@ Public Class ufrmRepOne
                 e.Handled = True
             ElseIf isMergeModel AndAlso names.Contains(Columns(e.ColumnIndex).Name) Then
                 Dim last As Boolean = e.RowIndex = RowCount - 1 OrElse Not SameAsAbove(e.ColumnIndex, e.RowIndex + 1)
-                Using br As New SolidBrush(e.CellStyle.BackColor)
+                Dim selected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0
+                Using br As New SolidBrush(If(selected, e.CellStyle.SelectionBackColor, e.CellStyle.BackColor))
                     e.Graphics.FillRectangle(br, e.CellBounds)
                 End Using
                 e.Graphics.DrawLine(SystemPens.ControlDark, e.CellBounds.Right - 1, e.CellBounds.Top, e.CellBounds.Right - 1, e.CellBounds.Bottom)

@@ -31,7 +31,7 @@ Public Class ReportTests
         Assert.Equal(130D, CDec(child("DAT13")))
         Assert.Equal(350D, CDec(child("DAT12")))
 
-        Answer(DialogResult.No)
+        ChooseFormat(1)
         frm.oPrtData()
         Assert.Equal("repYsallb1", frm.edtForm.PrintRepName)
         Assert.Equal("受控", pubShareHash("prtp3"))

@@ -73,6 +73,21 @@ Friend Module TestDb
     End Sub
 
     ''' <summary>
+    ''' Chooses, in the next print-format dialog, the format at intIndex.
+    ''' </summary>
+    Friend Sub ChooseFormat(ByVal intIndex As Integer)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Controls.OfType(Of ListBox).Any)
+                                 If dlg Is Nothing Then Return
+                                 tmr.Stop()
+                                 dlg.Controls.OfType(Of ListBox).Single.SelectedIndex = intIndex
+                                 dlg.DialogResult = DialogResult.OK
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>
     ''' Runs a statement on the test database.
     ''' </summary>
     Friend Sub Exec(ByVal strSQL As String)
