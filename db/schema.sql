@@ -103,10 +103,17 @@ create table tbyssyskm (
     SYSBH bigserial primary key, YER varchar(4), KMBH varchar(20), KMMC varchar(100), EASYCODE varchar(20),
     MEMO varchar(200), TYPID bigint, EXP3 bigint default 0, JDBH smallint default 0, ISQMTH smallint default 0,
     DAT01 numeric(18, 2) default 0, DAT02 numeric(18, 2) default 0, DAT03 numeric(18, 2) default 0,
-    DAT04 numeric(18, 2) default 0, DAT05 numeric(18, 2) default 0, DAT06 numeric(18, 2) default 0,
+    DAT04 numeric(18, 2) default 0, DAT05 numeric(18, 2) default 0, DAT06 numeric(18, 2) default 0, PX1 bigint,
     SHJG smallint default 0, SHZT varchar(20), SHGH varchar(20), SHNAM varchar(50), SHDAT varchar(30)
 );
 alter sequence tbyssyskm_SYSBH_seq restart with 2;
+-- PX1: the subject's top-level subject.
+create function tbyssyskm_px1() returns trigger language plpgsql as $$
+    begin
+        NEW.PX1 := case when isnull(NEW.EXP3, 0) = 0 then NEW.SYSBH else coalesce((select PX1 from tbyssyskm where SYSBH = NEW.EXP3), NEW.EXP3) end;
+        return NEW;
+    end $$;
+create trigger tbyssyskm_px1 before insert or update of EXP3 on tbyssyskm for each row execute function tbyssyskm_px1();
 -- Budget items: a subject's budget (DAT02) for an object (DAT07N: a department or employee,
 -- KMBH/KMMC its code and name) in a period DWRATE (YYYYMM month HSWB Y, YYYYQ quarter J, YYYY year).
 create table tbyssysxm (
@@ -259,7 +266,9 @@ select i.*, case when isnull(i.ISQMTH, 0) = 1 then i.DAT07N else e.DEPID end BMI
     coalesce((select sum(m.JF - m.DF) from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID
         where p.PZZ = 'S' and m.KMID = i.EXP3 and i.DAT07N in (m.BMID, m.EMPID) and pz_in_period(p.YER, p.YUE, i.DWRATE)), 0) DAT11,
     coalesce((select sum(m.JF - m.DF) from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID
-        where p.PZZ = 'Z' and m.KMID = i.EXP3 and i.DAT07N in (m.BMID, m.EMPID) and pz_in_period(p.YER, p.YUE, i.DWRATE)), 0) DAT12
+        where p.PZZ = 'Z' and m.KMID = i.EXP3 and i.DAT07N in (m.BMID, m.EMPID) and pz_in_period(p.YER, p.YUE, i.DWRATE)), 0) DAT12,
+    coalesce((select sum(m.JF - m.DF) from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID
+        where p.PZZ = 'Z' and p.GZZT = N'已过账' and m.KMID = i.EXP3 and i.DAT07N in (m.BMID, m.EMPID) and pz_in_period(p.YER, p.YUE, i.DWRATE)), 0) DAT14
 from tbyssysxm i left join employees e on e.SYSID = i.DAT07N;
 
 -- 预算编制 (module 250030): the items to enter and publish; TYPID the department for the tree.
@@ -349,3 +358,91 @@ insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SE
         '', '', ''),
     ('250060', N'各单位年度资金申请/实报一览', 'BudgetFundSummaryForm', 'vTbyssysmon_X', 'vTbyssysmon_X', 'LVKEY', 'LVKEY', 'vTbyssysmon_S', 'EXP2', 'KMMC', 'KMBH', ' order by EXP2, KMBH', 'Y', 'F',
         '', '', '');
+
+-- The state of each budget item: its budget (DAT01-DAT06, with the adjustments DAT11), what the
+-- claims used (DAT12: DAT13 not yet posted, DAT14 posted), what is left (DAT15) and available
+-- (DAT16 = DAT32, the period's budget), the actual claims (DAT31), the year's budget of its
+-- subject and object (DAT33); at every department level LV as vTbysmongrp groups them.
+create view vTbysxmst_L as
+with i as (
+    select g.*, case when g.LV = 0 then '0-' || g.SYSBH else g.LV || '-' || g.EXP3 || '-' || coalesce(g.G, 0) || '-' || g.DWRATE end SKEY,
+        coalesce((select sum(x.DAT02) from tbyssysxm x where x.EXP3 = g.EXP3 and x.DAT07N = g.DAT07N and x.YER = g.YER), 0) DAT33
+    from vTbysmongrp g),
+t as (
+    select LV, SKEY, min(SYSBH) SYSBH, max(YER) YER, max(DWRATE) DWRATE, max(HSWB) HSWB, max(EXP3) EXP3, max(EXP2) EXP2,
+        max(DAT07N) DAT07N, max(KMBH) KMBH, max(KMMC) KMMC, max(ISQMTH) ISQMTH, max(BMID) BMID, max(G) G, min(SHJG) SHJG,
+        sum(DAT01) DAT01, sum(DAT02) DAT02, sum(DAT03) DAT03, sum(DAT04) DAT04, sum(DAT05) DAT05, sum(DAT06) DAT06,
+        sum(DAT11) DAT11, sum(DAT12) DAT12, sum(DAT14) DAT14, sum(DAT33) DAT33
+    from i group by LV, SKEY)
+select t.LV, t.SKEY, case when t.LV = 0 then dm.DEPNAM else dg.DEPNAM end EXP1, t.EXP2, s.TYPID, t.EXP3, t.SYSBH, 0 PSYSBH,
+    case when t.LV = 0 then t.DAT07N else t.G end DAT07N, case when t.LV = 0 then t.KMBH else dg.DEPNO end KMBH,
+    case when t.LV = 0 then t.KMMC else dg.DEPNAM end KMMC, case when t.LV = 0 then t.ISQMTH else 1 end ISQMTH,
+    k.TYPBH, k.TYPNAM, s.MEMO, coalesce(s.JDBH, 0) JDBH, coalesce(lv.LEV, 0) TMP5, t.SHJG, t.HSWB, t.DWRATE, t.DWRATE DWRATE1, t.YER,
+    t.DAT01, t.DAT02, t.DAT03, t.DAT04, t.DAT05, t.DAT06, t.DAT11, t.DAT12, t.DAT12 - t.DAT14 DAT13, t.DAT14,
+    t.DAT02 + t.DAT11 - t.DAT12 DAT15, t.DAT02 + t.DAT11 DAT16, t.DAT12 DAT31, t.DAT02 + t.DAT11 DAT32, t.DAT33,
+    case when t.DAT02 + t.DAT11 <> 0 then round(t.DAT12 * 100 / (t.DAT02 + t.DAT11), 2) else 0 end DAT91,
+    case when t.DAT02 + t.DAT11 <> 0 then round((t.DAT02 + t.DAT11 - t.DAT12) * 100 / (t.DAT02 + t.DAT11), 2) else 0 end DAT92,
+    case when t.DAT02 + t.DAT11 <> 0 then round((t.DAT12 - t.DAT14) * 100 / (t.DAT02 + t.DAT11), 2) else 0 end DAT93,
+    t.DAT12 - t.DAT14 WGZJE
+from t left join tbyssyskm s on s.SYSBH = t.EXP3 left join tbyskind k on k.SYSID = s.TYPID
+    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = t.EXP3
+    left join departments dm on dm.SYSID = t.BMID left join departments dg on dg.SYSID = t.G;
+-- 预算执行状况 (250080) and 报销状况 (250090): by item (level 0) or department level 1-5.
+create view vTbyssysxmyebY as select * from vTbysxmst_L where LV = 0;
+create view vTbyssysxmyebY1 as select * from vTbysxmst_L where LV = 1;
+create view vTbyssysxmyebY2 as select * from vTbysxmst_L where LV = 2;
+create view vTbyssysxmyebY3 as select * from vTbysxmst_L where LV = 3;
+create view vTbyssysxmyebY4 as select * from vTbysxmst_L where LV = 4;
+create view vTbyssysxmyebY5 as select * from vTbysxmst_L where LV = 5;
+create view vTbyssysxmyebY_Y as select * from vTbysxmst_L where LV = 0;
+create view vTbyssysxmyebY_Y1 as select * from vTbysxmst_L where LV = 1;
+create view vTbyssysxmyebY_Y2 as select * from vTbysxmst_L where LV = 2;
+create view vTbyssysxmyebY_Y3 as select * from vTbysxmst_L where LV = 3;
+create view vTbyssysxmyebY_Y4 as select * from vTbysxmst_L where LV = 4;
+create view vTbyssysxmyebY_Y5 as select * from vTbysxmst_L where LV = 5;
+-- What their search looks in: each item under its key at every level; TYPID its department.
+create view vTbyssysxmyebY_S as
+select case when g.LV = 0 then '0-' || g.SYSBH else g.LV || '-' || g.EXP3 || '-' || coalesce(g.G, 0) || '-' || g.DWRATE end SKEY,
+    g.BMID TYPID, g.ISQMTH, g.DAT07N, g.EXP3, g.HSWB, g.DAT02, g.DWRATE, g.DWRATE YER, g.EXP2, g.KMMC, g.KMBH, g.DAT12 DAT31
+from vTbysmongrp g;
+
+-- 资金预算汇总 (250070): each subject (its subtree) and year: the budget (DAT02), the claims
+-- (DAT31), the budget requested (x1) and claimed (x2) by month M1-MC, the carried-forward budget
+-- (MD1) and the adjustments (ME1).
+create view vTbysfund as
+with y as (select distinct t.SYSBH, i.YER from vTbyssyskmtree t join tbyssysxm i on i.EXP3 = t.LEAF),
+c as (select t.SYSBH, c.YER, c.M, sum(c.AMT) AMT from vTbyssyskmtree t join vTbysclaim c on c.KMID = t.LEAF group by t.SYSBH, c.YER, c.M),
+b as (select t.SYSBH, i.YER, case when length(i.DWRATE) = 6 then cast(right(i.DWRATE, 2) as integer)
+        when length(i.DWRATE) = 5 then cast(right(i.DWRATE, 1) as integer) * 3 - 2 else 1 end M, sum(i.DAT02) AMT
+    from vTbyssyskmtree t join tbyssysxm i on i.EXP3 = t.LEAF group by t.SYSBH, i.YER, 3)
+select y.YER || '-' || s.SYSBH FKEY, y.YER Y, s.TYPID, k.TYPBH, k.TYPNAM, s.SYSBH, s.EXP3 PSYSBH, s.KMBH, s.KMMC,
+    coalesce(s.JDBH, 0) JDBH, s.SHJG, coalesce(lv.LEV, 0) TMP5,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER), 0) DAT02,
+    coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER), 0) DAT31,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 1), 0) M11, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 1), 0) M12,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 2), 0) M21, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 2), 0) M22,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 3), 0) M31, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 3), 0) M32,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 4), 0) M41, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 4), 0) M42,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 5), 0) M51, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 5), 0) M52,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 6), 0) M61, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 6), 0) M62,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 7), 0) M71, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 7), 0) M72,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 8), 0) M81, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 8), 0) M82,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 9), 0) M91, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 9), 0) M92,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 10), 0) MA1, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 10), 0) MA2,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 11), 0) MB1, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 11), 0) MB2,
+    coalesce((select sum(AMT) from b where b.SYSBH = s.SYSBH and b.YER = y.YER and M = 12), 0) MC1, coalesce((select sum(AMT) from c where c.SYSBH = s.SYSBH and c.YER = y.YER and M = 12), 0) MC2,
+    coalesce((select sum(j.DAT02) from tbyssysxmjz j join vTbyssyskmtree t on t.LEAF = j.EXP3 where t.SYSBH = s.SYSBH and j.YER = y.YER), 0) MD1, 0 MD2,
+    coalesce((select sum(m.JF - m.DF) from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID join vTbyssyskmtree t on t.LEAF = m.KMID
+        where p.PZZ = 'S' and t.SYSBH = s.SYSBH and p.YER = y.YER), 0) ME1, 0 ME2
+from y join tbyssyskm s on s.SYSBH = y.SYSBH left join tbyskind k on k.SYSID = s.TYPID
+    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+-- What its search looks in: each item under every subject above it.
+create view vTbysfund_S as
+select i.YER || '-' || t.SYSBH FKEY, i.YER Y, s.TYPID, i.HSWB, coalesce(lv.LEV, 0) TMP5, s.KMBH, s.KMMC
+from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 join tbyssyskm s on s.SYSBH = t.SYSBH
+    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+
+insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, MASTDAT, ISBILL) values
+    ('250070', N'资金预算汇总', 'FundBudgetSummaryForm', 'vTbysfund', 'vTbysfund', 'FKEY', 'FKEY', 'vTbysfund_S', 'KMBH', 'KMMC', '', ' order by Y, TYPBH, KMBH', 'Y', 'F'),
+    ('250080', N'预算执行状况', 'BudgetStatusForm', 'vTbyssysxmyebY', 'vTbyssysxmyebY', 'SKEY', 'SKEY', 'vTbyssysxmyebY_S', 'EXP2', 'KMMC', 'KMBH', ' order by EXP2, KMBH, DWRATE', 'DWRATE', 'F'),
+    ('250090', N'报销状况', 'ExpenseStatusForm', 'vTbyssysxmyebY_Y', 'vTbyssysxmyebY_Y', 'SKEY', 'SKEY', 'vTbyssysxmyebY_S', 'EXP2', 'KMMC', 'KMBH', ' order by EXP2, KMBH, DWRATE', 'DWRATE', 'F');

@@ -5,16 +5,7 @@ Imports MicoLibrary.sysUtils
 Public Class BudgetEntryTests
     Public Sub New()
         TestDb.Open()
-        Exec("delete from tbyskind; delete from tbyssyskm; delete from tbyssysxm; delete from tbyssyspz; delete from tbyssyspzmx; delete from tbysdept;" &
-             "delete from departments where SYSID>=100; delete from employees where SYSID>=100; update tbcwparam set valstr='0' where namstr='ysysegl';" &
-             "insert into departments (SYSID,PREID,DEPNO,DEPNAM,部門級別) values (100,0,'D10',N'业务部',1),(101,100,'D11',N'销售科',2);" &
-             "insert into employees (SYSID,EMPNO,EMPNAM,DEPID) values (102,'B007',N'张三',101);" &
-             "insert into tbyskind (SYSID,PREID,TYPBH,TYPNAM) values (1,0,'FY',N'费用类');" &
-             "insert into tbyssyskm (SYSBH,YER,KMBH,KMMC,TYPID,EXP3) values (10,'2026','6601',N'差旅费',1,0),(11,'2026','660101',N'国内差旅',1,10),(12,'2026','6602',N'办公费',1,0);" &
-             "insert into tbyssysxm (SYSBH,YER,DWRATE,HSWB,EXP3,EXP2,DAT07N,KMBH,KMMC,ISQMTH,DAT02) values " &
-             "(30,'2026','202612','Y',11,N'国内差旅',100,'D10',N'业务部',1,400),(31,'2026','202612','Y',11,N'国内差旅',102,'B007',N'张三',0,100),(32,'2026','202612','Y',12,N'办公费',101,'D11',N'销售科',1,300);" &
-             "insert into tbyssyspz (SYSBH,PZRQ,YER,YUE,PZZ,PZXH) values (40,'2026-12-05','2026','12','Z',1);" &
-             "insert into tbyssyspzmx (PZID,KMID,BMID,EMPID,JF) values (40,11,101,102,60)")
+        BudgetData()
     End Sub
 
     Private Function Items(ByVal frm As MYERP.ufrmRepOne) As String()
@@ -105,7 +96,7 @@ Public Class BudgetEntryTests
         frm.dat1.Value = New Date(2026, 1, 1) : frm.dat2.Value = New Date(2026, 1, 1)
 
         frm.udDept.Value = 1
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.udDept, {EventArgs.Empty})
+        ClickOn(frm.udDept)
         Assert.Equal("100", getFieldValue("tbysdept", "C1", " where SYSID=101 and SUBID=101"))
         frm.btnFind.PerformClick()
         Dim rows As DataRow() = tbl.Select("EXP2<>'合计(∑)'", "EXP2")

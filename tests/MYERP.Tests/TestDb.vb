@@ -88,6 +88,39 @@ Friend Module TestDb
     End Sub
 
     ''' <summary>
+    ''' The back colour the form's CellFormatting gives the row whose strColumn holds strValue.
+    ''' </summary>
+    Friend Function RowColor(ByVal grid As DataGridView, ByVal strColumn As String, ByVal strValue As String) As Drawing.Color
+        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(strColumn).Value.ToString = strValue)
+        Dim args As New DataGridViewCellFormattingEventArgs(0, row.Index, row.Cells(0).Value, GetType(String), New DataGridViewCellStyle)
+        GetType(DataGridView).GetMethod("OnCellFormatting", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {args})
+        Return args.CellStyle.BackColor
+    End Function
+
+    ''' <summary>
+    ''' Clicks a control that its form handles on Click (NumericUpDown and the like).
+    ''' </summary>
+    Friend Sub ClickOn(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Departments on two levels, an employee, subjects, budget items and claims for the reports.
+    ''' </summary>
+    Friend Sub BudgetData()
+        Exec("delete from tbyskind; delete from tbyssyskm; delete from tbyssysxm; delete from tbyssysxmjz; delete from tbyssyspz; delete from tbyssyspzmx; delete from tbysdept;" &
+             "delete from departments where SYSID>=100; delete from employees where SYSID>=100; update tbcwparam set valstr='0' where namstr='ysysegl';" &
+             "insert into departments (SYSID,PREID,DEPNO,DEPNAM,部門級別) values (100,0,'D10',N'业务部',1),(101,100,'D11',N'销售科',2);" &
+             "insert into employees (SYSID,EMPNO,EMPNAM,DEPID) values (102,'B007',N'张三',101);" &
+             "insert into tbyskind (SYSID,PREID,TYPBH,TYPNAM) values (1,0,'FY',N'费用类');" &
+             "insert into tbyssyskm (SYSBH,YER,KMBH,KMMC,TYPID,EXP3) values (10,'2026','6601',N'差旅费',1,0),(11,'2026','660101',N'国内差旅',1,10),(12,'2026','6602',N'办公费',1,0);" &
+             "insert into tbyssysxm (SYSBH,YER,DWRATE,HSWB,EXP3,EXP2,DAT07N,KMBH,KMMC,ISQMTH,DAT02) values " &
+             "(30,'2026','202612','Y',11,N'国内差旅',100,'D10',N'业务部',1,400),(31,'2026','202612','Y',11,N'国内差旅',102,'B007',N'张三',0,100),(32,'2026','202612','Y',12,N'办公费',101,'D11',N'销售科',1,300);" &
+             "insert into tbyssyspz (SYSBH,PZRQ,YER,YUE,PZZ,PZXH) values (40,'2026-12-05','2026','12','Z',1);" &
+             "insert into tbyssyspzmx (PZID,KMID,BMID,EMPID,JF) values (40,11,101,102,60)")
+    End Sub
+
+    ''' <summary>
     ''' Runs a statement on the test database.
     ''' </summary>
     Friend Sub Exec(ByVal strSQL As String)
