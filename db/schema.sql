@@ -4,6 +4,9 @@
 -- The reports' views are small queries that JIT compilation only slows down.
 do $$ begin execute 'alter database ' || quote_ident(current_database()) || ' set jit = off'; end $$;
 
+-- Functions may name the tables defined further down.
+set check_function_bodies = off;
+
 -- SQL Server's isnull(a,b) and + on text.
 create function isnull(anycompatible, anycompatible) returns anycompatible
     language sql immutable as 'select coalesce($1, $2)';
@@ -82,10 +85,75 @@ create table TBYSJK (
 -- Record numbers 0 and 1 stand for no record in the event log (tbsysevent.sysbh).
 alter sequence TBYSJK_SYSBH_seq restart with 2;
 
+-- Settlement slips of the petty-cash accounts (CFGH the account): repaid (HKJE), claims paid
+-- (ZFJE) and claims set off against the loans (CJJE); the balances before (BEFJK owed, BEFBX
+-- claims unpaid); SHJG 0 and SHZT 已作废 when voided.
+create table TBYSJSD (
+    SYSBH bigserial primary key, DJNO varchar(20), DAT varchar(10), YER varchar(6), CFGH bigint, EMPID bigint, EMPNAM varchar(50),
+    BEFJK numeric(18, 2) default 0, BEFBX numeric(18, 2) default 0, HKJE numeric(18, 2) default 0, ZFJE numeric(18, 2) default 0,
+    CJJE numeric(18, 2) default 0, SHZT varchar(20) default N'正常', SHJG smallint default 1, LEFTDAY smallint default 1,
+    ZDRGH varchar(20), ZDRNAM varchar(50)
+);
+alter sequence TBYSJSD_SYSBH_seq restart with 2;
+-- The loans of an account's holder and kind paid out (确认) in periods p1 to p2 (yyyyMM).
+create function jk_loan(bigint, varchar, integer, integer) returns numeric language sql stable as $$
+    select coalesce(sum(ISJ), 0) from TBYSJK where EMPID = $1 and QRZT = N'已确认' and cast(YER as integer) between $3 and $4
+        and case ZJLB when N'出纳备用金提款' then 'A' when N'定额备用金借款' then 'B' else 'C' end = $2 $$;
+-- What an account's valid slips of periods p1 to p2 repaid (kind 1), paid (2) or set off (3).
+create function jk_slip(bigint, integer, integer, integer) returns numeric language sql stable as $$
+    select coalesce(sum(case $2 when 1 then HKJE when 2 then ZFJE else CJJE end), 0) from TBYSJSD
+    where CFGH = $1 and SHJG = 1 and cast(YER as integer) between $3 and $4 $$;
+-- The approved expense claims of an employee in periods p1 to p2.
+create function jk_claim(bigint, integer, integer) returns numeric language sql stable as $$
+    select coalesce(sum(p.XX), 0) from tbyssyspz p join employees e on e.EMPNO = p.EMPNO
+    where e.SYSID = $1 and p.PZZ = 'Z' and p.SHZT = N'已审核' and cast(p.YER || lpad(p.YUE, 2, '0') as integer) between $2 and $3 $$;
+
 -- The accounts with what their holder owes: DAT11234 the loans paid out and not yet returned.
 create view vTbysmoneyye as
-select m.*, coalesce((select sum(j.ISJ) from TBYSJK j where j.EMPID = m.EMPID and j.QRZT = N'已确认'), 0) DAT11234
+select m.*, jk_loan(m.EMPID, m.HSTYP, 0, m.YER) - jk_slip(m.ITEMID, 1, 0, m.YER) - jk_slip(m.ITEMID, 3, 0, m.YER) DAT11234
 from TBYSMONEY m;
+
+-- 备用金账户 (module 250110), each account in its period: the loans owed at the month's start
+-- (DAT11), lent (DAT12), repaid (DAT13) and set off (DAT14) in the month, and what is owed after
+-- (DAT11234); the same for the year (DAT15-DAT18, DAT15678); the claims unpaid at the month's
+-- start (DAT21), claimed (DAT22), paid (DAT23) and set off (DAT24) in the month, and unpaid after
+-- (DAT21234); the same for the year (DAT25-DAT28, DAT25678); the cash paid out and returned in
+-- the month (DAT31, DAT32) and the year (DAT33, DAT34); the limit (DAT35) and what it leaves to
+-- lend (DAT36); all that is open (DAT37) and the holder's net debt (DAT38). Claims count on
+-- accounts other than the cashier's (A).
+create view vTbysmoneyzh as
+with a as (
+    select m.*, m.YER / 100 * 100 + 1 Y0, case when m.HSTYP = 'A' then 0 else 1 end CL from TBYSMONEY m),
+b as (
+    select a.*,
+        jk_loan(EMPID, HSTYP, 0, YER - 1) - jk_slip(ITEMID, 1, 0, YER - 1) - jk_slip(ITEMID, 3, 0, YER - 1) DAT11,
+        jk_loan(EMPID, HSTYP, YER, YER) DAT12, jk_slip(ITEMID, 1, YER, YER) DAT13, jk_slip(ITEMID, 3, YER, YER) DAT14,
+        jk_loan(EMPID, HSTYP, 0, Y0 - 1) - jk_slip(ITEMID, 1, 0, Y0 - 1) - jk_slip(ITEMID, 3, 0, Y0 - 1) DAT15,
+        jk_loan(EMPID, HSTYP, Y0, YER) DAT16, jk_slip(ITEMID, 1, Y0, YER) DAT17, jk_slip(ITEMID, 3, Y0, YER) DAT18,
+        CL * (jk_claim(EMPID, 0, YER - 1) - jk_slip(ITEMID, 2, 0, YER - 1) - jk_slip(ITEMID, 3, 0, YER - 1)) DAT21,
+        CL * jk_claim(EMPID, YER, YER) DAT22, jk_slip(ITEMID, 2, YER, YER) DAT23, CL * jk_slip(ITEMID, 3, YER, YER) DAT24,
+        CL * (jk_claim(EMPID, 0, Y0 - 1) - jk_slip(ITEMID, 2, 0, Y0 - 1) - jk_slip(ITEMID, 3, 0, Y0 - 1)) DAT25,
+        CL * jk_claim(EMPID, Y0, YER) DAT26, jk_slip(ITEMID, 2, Y0, YER) DAT27, CL * jk_slip(ITEMID, 3, Y0, YER) DAT28
+    from a)
+select case HSTYP when 'A' then N'出纳备用金' when 'B' then N'定额备用金' else N'临时备用金' end HSTYPNAM, BMNAM, EMPNAM, E4,
+    DAT11, DAT12, DAT13, DAT14, DAT11 + DAT12 - DAT13 - DAT14 DAT11234,
+    DAT15, DAT16, DAT17, DAT18, DAT15 + DAT16 - DAT17 - DAT18 DAT15678,
+    DAT21, DAT22, DAT23, DAT24, DAT21 + DAT22 - DAT23 - DAT24 DAT21234,
+    DAT25, DAT26, DAT27, DAT28, DAT25 + DAT26 - DAT27 - DAT28 DAT25678,
+    DAT12 + DAT23 DAT31, DAT13 DAT32, DAT16 + DAT27 DAT33, DAT17 DAT34, E4 DAT35,
+    case when E4 > 0 then E4 - (DAT11 + DAT12 - DAT13 - DAT14) else 0 end DAT36,
+    DAT11 + DAT12 - DAT13 - DAT14 + DAT21 + DAT22 - DAT23 - DAT24 DAT37,
+    DAT11 + DAT12 - DAT13 - DAT14 - (DAT21 + DAT22 - DAT23 - DAT24) DAT38,
+    ITEMID, cast(YER as varchar) YER, cast(case when YER % 100 = 1 then YER - 89 else YER - 1 end as varchar) PYER,
+    cast(case when YER % 100 = 12 then YER + 89 else YER + 1 end as varchar) NYER, YER / 100 N, YER % 100 Y,
+    BMID, EMPID, HSTYP, E1, E2, ITEMID E3, E5, ITEMID E3ITEM, FREOK <> 0 FREOK
+from b;
+
+-- The settlement slips as the account form lists them.
+create view vTbysjsd as
+select j.DJNO, j.DAT, j.YER, j.EMPNAM, case m.HSTYP when 'A' then N'出纳备用金' when 'B' then N'定额备用金' else N'临时备用金' end HSTYPNAM,
+    j.SHZT, j.BEFJK, j.BEFBX, j.HKJE, j.ZFJE, j.CJJE, j.ZDRNAM, j.SYSBH, j.CFGH, j.SHJG <> 0 SHJG, j.LEFTDAY
+from TBYSJSD j left join TBYSMONEY m on m.ITEMID = j.CFGH;
 
 insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, AUTOBH, ISBILL,
     HJ1_KSZT, HJ1_JSZT, HJ1_INSSTAFIED, HJ1_COND_F, HJ1_INSNAMFIED, HJ1_INSGHFIED, HJ1_INSDATFIED, HJ1_PIC, HJ1_PIC_F,
@@ -446,3 +514,33 @@ insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SE
     ('250070', N'资金预算汇总', 'FundBudgetSummaryForm', 'vTbysfund', 'vTbysfund', 'FKEY', 'FKEY', 'vTbysfund_S', 'KMBH', 'KMMC', '', ' order by Y, TYPBH, KMBH', 'Y', 'F'),
     ('250080', N'预算执行状况', 'BudgetStatusForm', 'vTbyssysxmyebY', 'vTbyssysxmyebY', 'SKEY', 'SKEY', 'vTbyssysxmyebY_S', 'EXP2', 'KMMC', 'KMBH', ' order by EXP2, KMBH, DWRATE', 'DWRATE', 'F'),
     ('250090', N'报销状况', 'ExpenseStatusForm', 'vTbyssysxmyebY_Y', 'vTbyssysxmyebY_Y', 'SKEY', 'SKEY', 'vTbyssysxmyebY_S', 'EXP2', 'KMMC', 'KMBH', ' order by EXP2, KMBH, DWRATE', 'DWRATE', 'F');
+
+-- 费用报销分级汇总 (250120): each subject (its subtree) and year: the claims (DAT31), the budget
+-- with its adjustments (DAT32), the claims of the year before (DAT33) and the budget (DAT02).
+create view vTbysfeeY as
+with y as (
+    select distinct t.SYSBH, i.YER from vTbyssyskmtree t join tbyssysxm i on i.EXP3 = t.LEAF
+    union select distinct t.SYSBH, c.YER from vTbyssyskmtree t join vTbysclaim c on c.KMID = t.LEAF)
+select y.YER || '-' || s.SYSBH YKEY, y.YER, s.TYPID, k.TYPBH, k.TYPNAM, s.SYSBH, s.EXP3 PSYSBH, s.KMBH, s.KMMC,
+    coalesce(s.JDBH, 0) JDBH, s.SHJG, coalesce(lv.LEV, 0) TMP5,
+    coalesce((select sum(i.DAT02) from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 where t.SYSBH = s.SYSBH and i.YER = y.YER), 0) DAT02,
+    coalesce((select sum(c.AMT) from vTbysclaim c join vTbyssyskmtree t on t.LEAF = c.KMID where t.SYSBH = s.SYSBH and c.YER = y.YER), 0) DAT31,
+    coalesce((select sum(i.DAT02 + i.DAT11) from vTbysxmx i join vTbyssyskmtree t on t.LEAF = i.EXP3 where t.SYSBH = s.SYSBH and i.YER = y.YER), 0) DAT32,
+    coalesce((select sum(c.AMT) from vTbysclaim c join vTbyssyskmtree t on t.LEAF = c.KMID where t.SYSBH = s.SYSBH and c.YER = cast(cast(y.YER as integer) - 1 as varchar)), 0) DAT33
+from y join tbyssyskm s on s.SYSBH = y.SYSBH left join tbyskind k on k.SYSID = s.TYPID
+    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+-- What its search looks in: the budget periods and the claim months under every subject above.
+create view vTbysfeeY_S as
+select i.YER || '-' || t.SYSBH YKEY, i.DWRATE, i.HSWB, i.DWRATE YER, s.TYPID, coalesce(lv.LEV, 0) TMP5, s.KMBH, s.KMMC,
+    (select sum(c.AMT) from vTbysclaim c where c.KMID = i.EXP3 and c.YER = i.YER) DAT31
+from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 join tbyssyskm s on s.SYSBH = t.SYSBH
+    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH
+union all
+select c.YER || '-' || t.SYSBH, c.YER || lpad(cast(c.M as varchar), 2, '0'), 'Y', c.YER || lpad(cast(c.M as varchar), 2, '0'), s.TYPID,
+    coalesce(lv.LEV, 0), s.KMBH, s.KMMC, c.AMT
+from vTbysclaim c join vTbyssyskmtree t on t.LEAF = c.KMID join tbyssyskm s on s.SYSBH = t.SYSBH
+    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+
+insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, MASTDAT, ISBILL, DGRDDET1, T19, T20) values
+    ('250110', N'备用金账户与还款结算', 'PettyCashSettlementForm', 'vTbysmoneyzh', 'vTbysmoneyzh', 'ITEMID', 'ITEMID', 'vTbysmoneyzh', 'EMPNAM', 'BMNAM', 'HSTYPNAM', ' order by HSTYP, BMID, EMPID', '', 'F', 'vTbysjsd', '', ''),
+    ('250120', N'费用报销分级汇总', 'ufrmYsKmyeb_Y', 'vTbysfeeY', 'vTbysfeeY', 'YKEY', 'YKEY', 'vTbysfeeY_S', 'KMBH', 'KMMC', '', ' order by YER, TYPBH, KMBH', 'DWRATE', 'F', '', '', '');

@@ -369,7 +369,7 @@ Public Class PettyCashSettlementForm
                 MessageBox.Show(readValue("此账户不可注销！因其借款尚未全部结清。", ShowTyp))
                 Return
             End If
-            If dgvView.CurrentRow.Cells("DAT15678").Value > 0 Then
+            If dgvView.CurrentRow.Cells("DAT21234").Value > 0 Then
                 MessageBox.Show(readValue("此账户不可注销！因其报销尚未全部结清。", ShowTyp))
                 Return
             End If

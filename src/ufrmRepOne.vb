@@ -12,7 +12,7 @@ Public Class ufrmRepOne
     Friend edtForm As ufrmFindOne.TFrmEdit
     Friend myhashTab As Hashtable
     Friend WithEvents tsMain As ToolStrip
-    Friend WithEvents Button1, Button2, Button5, Button6, Button8, btnAdd, btnClose As ToolStripButton
+    Friend WithEvents Button1, Button2, Button5, Button6, Button8, btnAdd, btnPrint, btnClose As ToolStripButton
     Friend WithEvents tcMain As TabControl
     Friend WithEvents tabPage1 As TabPage
     Friend WithEvents pnlShowClient As Panel
@@ -36,7 +36,8 @@ Public Class ufrmRepOne
         myhashTab = New Hashtable
         Me.tsMain = New ToolStrip
         Me.Button1 = New ToolStripButton("保存")
-        Me.Button2 = New ToolStripButton("预览")
+        Me.Button2 = New ToolStripButton("删除")
+        Me.btnPrint = New ToolStripButton("预览")
         Me.Button5 = New ToolStripButton("审核")
         Me.Button6 = New ToolStripButton("反审核")
         Me.Button8 = New ToolStripButton("模块")
@@ -60,7 +61,7 @@ Public Class ufrmRepOne
         Me.lbSYSBH = New Label
         Me.cmsMenu = New ContextMenuStrip
         Me.SuspendLayout()
-        Me.tsMain.Items.AddRange(New ToolStripItem() {Me.btnAdd, Me.Button1, Me.Button2, Me.Button5, Me.Button6, Me.Button8, Me.btnClose})
+        Me.tsMain.Items.AddRange(New ToolStripItem() {Me.btnAdd, Me.Button1, Me.Button2, Me.btnPrint, Me.Button5, Me.Button6, Me.Button8, Me.btnClose})
         Me.tsMain.Items.Add(New ToolStripControlHost(Me.lbSYSBH))
         '
         'pnlBottom: the search bar
@@ -168,10 +169,14 @@ Public Class ufrmRepOne
         oSavData()
     End Sub
 
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
+        oDelData()
+    End Sub
+
     ''' <summary>
     ''' oPrtData chooses the report; the preview gets it with the list's table and prtp1-3.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
+    Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrint.Click
         If oPrtData() = False Then Exit Sub
         ufrmReportView.ShowReport(edtForm.PrintRepName, edtForm.Mainds.Tables(myhashTab("MASTTAB")), pubShareHash)
     End Sub
@@ -221,6 +226,15 @@ Public Class ufrmRepOne
     Friend Overridable Function oUnChkData(ByVal chkFlag As String, Optional ByVal chkFlagNam As String = "") As Boolean
         Return True
     End Function
+
+    ''' <summary>
+    ''' The columns a detail grid adds to those of its table: a check box to choose rows with
+    ''' (blMulti) and the action button of each row (blButton).
+    ''' </summary>
+    Friend Sub initGridColumns(ByVal strBH As String, ByVal strGrid As String, ByVal grid As DataGridView, ByVal strEmpNo As String, ByVal blMulti As Boolean, ByVal strTable As String, ByVal blT19 As Boolean, ByVal blT20 As Boolean, ByVal blButton As Boolean)
+        If blMulti Then grid.Columns.Insert(0, New DataGridViewCheckBoxColumn With {.Name = "CHK", .HeaderText = ""})
+        If blButton Then grid.Columns.Add(New DataGridViewButtonColumn With {.Name = "BTN", .HeaderText = readValue("操作", ShowTyp), .Text = readValue("作废", ShowTyp), .UseColumnTextForButtonValue = True})
+    End Sub
 
     ''' <summary>
     ''' Repaints the span headers while the grid scrolls or its columns change width.

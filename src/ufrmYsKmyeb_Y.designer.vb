@@ -27,7 +27,7 @@ Partial Class ufrmYsKmyeb_Y
         Me.OleDbCommand1 = New System.Data.OleDb.OleDbCommand
         Me.selCommand = New System.Data.OleDb.OleDbCommand
         Me.updCommand = New System.Data.OleDb.OleDbCommand
-        Me.DsMain = New MicoLibrary.dsLibrary
+        Me.DsMain = New MYERP.dsLibrary
         Me.img = New System.Windows.Forms.ImageList(Me.components)
         Me.chkHide = New System.Windows.Forms.CheckBox
         Me.tvData = New System.Windows.Forms.TreeView
@@ -527,7 +527,7 @@ Partial Class ufrmYsKmyeb_Y
     Friend WithEvents OleDbCommand1 As System.Data.OleDb.OleDbCommand
     Friend WithEvents selCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents updCommand As System.Data.OleDb.OleDbCommand
-    Friend WithEvents DsMain As MicoLibrary.dsLibrary
+    Friend WithEvents DsMain As MYERP.dsLibrary
     Friend WithEvents img As System.Windows.Forms.ImageList
     Friend WithEvents chkHide As System.Windows.Forms.CheckBox
     Friend WithEvents tvData As System.Windows.Forms.TreeView

@@ -62,7 +62,7 @@ Public Class LoanTests
 
     <Fact>
     Public Sub SignIsRefusedOverTheLimitWithRuleTwoAndWithoutAnAccount()
-        Exec("insert into TBYSJK (EMPID,ISJ,QRZT) values (7,800,N'已确认')")
+        Exec("insert into TBYSJK (EMPID,YER,ZJLB,ISJ,QRZT) values (7,'202612',N'定额备用金借款',800,N'已确认')")
         Dim sysbh As String = NewLoan("500")
         Sign("A", DialogResult.OK, DialogResult.OK)
         Assert.Equal("超额度拒绝", Seen(0).Text)

@@ -57,6 +57,20 @@ Friend Module TestDb
     End Function
 
     ''' <summary>
+    ''' Runs act on the next modal dialog, as a user filling it in.
+    ''' </summary>
+    Friend Sub OnDialog(Of T As Form)(ByVal act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As T = Application.OpenForms.OfType(Of T).LastOrDefault(Function(f) f.Modal)
+                                 If dlg Is Nothing Then Return
+                                 tmr.Stop()
+                                 act(dlg)
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>
     ''' Chooses, in the next picker, the row whose column strColumn holds strValue.
     ''' </summary>
     Friend Sub Pick(ByVal strColumn As String, ByVal strValue As String)
@@ -96,6 +110,14 @@ Friend Module TestDb
         GetType(DataGridView).GetMethod("OnCellFormatting", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {args})
         Return args.CellStyle.BackColor
     End Function
+
+    ''' <summary>
+    ''' Clicks a grid's cell, as the user does.
+    ''' </summary>
+    Friend Sub ClickCell(ByVal grid As DataGridView, ByVal cell As DataGridViewCell)
+        grid.CurrentCell = cell
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex)})
+    End Sub
 
     ''' <summary>
     ''' Clicks a control that its form handles on Click (NumericUpDown and the like).
