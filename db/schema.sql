@@ -544,3 +544,24 @@ from vTbysclaim c join vTbyssyskmtree t on t.LEAF = c.KMID join tbyssyskm s on s
 insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, MASTDAT, ISBILL, DGRDDET1, T19, T20) values
     ('250110', N'备用金账户与还款结算', 'PettyCashSettlementForm', 'vTbysmoneyzh', 'vTbysmoneyzh', 'ITEMID', 'ITEMID', 'vTbysmoneyzh', 'EMPNAM', 'BMNAM', 'HSTYPNAM', ' order by HSTYP, BMID, EMPID', '', 'F', 'vTbysjsd', '', ''),
     ('250120', N'费用报销分级汇总', 'ufrmYsKmyeb_Y', 'vTbysfeeY', 'vTbysfeeY', 'YKEY', 'YKEY', 'vTbysfeeY_S', 'KMBH', 'KMMC', '', ' order by YER, TYPBH, KMBH', 'DWRATE', 'F', '', '', '');
+
+-- Suppliers (供商), warehouses and materials that a voucher line may name.
+create table tbgys (SYSID serial primary key, BH varchar(20), MC varchar(100));
+create table tbck (SYSID serial primary key, BH varchar(20), MC varchar(100));
+create table tbwl (SYSID serial primary key, BH varchar(20), MC varchar(100), DW varchar(20), DJ numeric(18, 4) default 0);
+
+-- The vouchers of each kind: expense claims (Z, module 250021) and budget adjustments (S, 250022).
+create view vTbyssyspzZ as select * from tbyssyspz where PZZ = 'Z';
+create view vTbyssyspzS as select * from tbyssyspz where PZZ = 'S';
+
+insert into tbsystyp (kind, val) values (N'财务结算', N'现金'), (N'财务结算', N'转账'), (N'报销摘要', N'差旅费报销'),
+    (N'报销摘要', N'办公用品报销'), (N'调整摘要', N'预算追加'), (N'调整摘要', N'预算调减');
+insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, AUTOBH, ISBILL,
+    HJ1_KSZT, HJ1_JSZT, HJ1_INSSTAFIED, HJ1_COND_F, HJ1_INSNAMFIED, HJ1_INSGHFIED, HJ1_INSDATFIED, HJ1_PIC, HJ1_PIC_F,
+    HJ2_KSZT, HJ2_JSZT, HJ2_INSSTAFIED, HJ2_COND_F, HJ2_INSNAMFIED, HJ2_INSGHFIED, HJ2_INSDATFIED, HJ2_PIC, HJ2_PIC_F,
+    HJ3_KSZT, HJ3_JSZT, HJ3_INSSTAFIED, HJ3_COND_F, HJ3_INSNAMFIED, HJ3_INSGHFIED, HJ3_INSDATFIED, HJ3_PIC, HJ3_PIC_F)
+select v.BH, v.MODNAM, 'ufrmYssystz', 'tbyssyspz', v.VIEWNAM, 'SYSBH', 'SYSBH', v.VIEWNAM, 'BILLNO', 'EMPNAM', 'ZY', ' order by SYSBH', '1', 'F',
+    N'未审核', N'已审核', 'SHZT', N'isnull(FHZT,N'''')<>N''已复核''', 'SHNAM', 'SHGH', 'SHDAT', 'SHPIC', 'SHPIC_F',
+    N'未复核', N'已复核', 'FHZT', N'SHZT=N''已审核'' and isnull(GZZT,N'''')<>N''已过账''', 'FHNAM', 'FHGH', 'FHDAT', 'FHPIC', 'FHPIC_F',
+    N'未过账', N'已过账', 'GZZT', N'FHZT=N''已复核''', 'GZNAM', 'GZGH', 'GZDAT', 'GZPIC', 'GZPIC_F'
+from (values ('250021', N'费用报销单', 'vTbyssyspzZ'), ('250022', N'预算调整单', 'vTbyssyspzS')) v(BH, MODNAM, VIEWNAM);

@@ -139,7 +139,7 @@ Partial Public Class ufrmYssystz
         Return True
     End Function
 
-    Private Sub ufrmYssystz_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub ufrmYssystz_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.cmbPZZ.Items.Clear()
         Me.cmbPZZ.Items.Add("Z")
         Me.cmbPZZ.Items.Add("S")

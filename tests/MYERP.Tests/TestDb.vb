@@ -120,10 +120,10 @@ Friend Module TestDb
     End Sub
 
     ''' <summary>
-    ''' Clicks a control that its form handles on Click (NumericUpDown and the like).
+    ''' Clicks (or, with OnDoubleClick, double-clicks) a control, as the user does.
     ''' </summary>
-    Friend Sub ClickOn(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    Friend Sub ClickOn(ByVal ctl As Control, Optional ByVal strEvent As String = "OnClick")
+        GetType(Control).GetMethod(strEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
     End Sub
 
     ''' <summary>
