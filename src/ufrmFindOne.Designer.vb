@@ -158,12 +158,19 @@ Partial Public Class ufrmFindOne
     End Sub
 
     ''' <summary>
+    ''' The master table's key column (MASTKEY, else SYSBH).
+    ''' </summary>
+    Private Function KeyName() As String
+        Return returnStr(myhashTab("MASTKEY").ToString.Trim = "", "SYSBH", myhashTab("MASTKEY").ToString.Trim)
+    End Function
+
+    ''' <summary>
     ''' lbSysbh follows the current record's key.
     ''' </summary>
     Friend Sub bsMain_CurrentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsMain.CurrentChanged
         Dim drv As DataRowView = TryCast(bsMain.Current, DataRowView)
         If drv Is Nothing Then Exit Sub
-        lbSysbh.Text = readValue(drv(returnStr(myhashTab("MASTKEY").ToString.Trim = "", "SYSBH", myhashTab("MASTKEY").ToString.Trim)), "")
+        lbSysbh.Text = readValue(drv(KeyName()), "")
         If lbSysbh.Text = "" Then lbSysbh.Text = "0"
     End Sub
 
@@ -194,11 +201,10 @@ Partial Public Class ufrmFindOne
             For Each col As DataColumn In tbl.Columns
                 If Not col.ReadOnly And Not col.AutoIncrement Then drw(col) = drv.Row(col)
             Next
-            drw(returnStr(myhashTab("MASTKEY").ToString.Trim = "", "SYSBH", myhashTab("MASTKEY").ToString.Trim)) = DBNull.Value
+            drw(KeyName()) = DBNull.Value
         End If
         tbl.Rows.Add(drw)
-        bsMain.Position = bsMain.Find(returnStr(myhashTab("MASTKEY").ToString.Trim = "", "SYSBH", myhashTab("MASTKEY").ToString.Trim), DBNull.Value)
-        If bsMain.Position < 0 Then bsMain.Position = bsMain.Count - 1
+        bsMain.Position = bsMain.Count - 1
         tabEdit.SelectedTab = tabMain
         Return True
     End Function
@@ -217,7 +223,7 @@ Partial Public Class ufrmFindOne
     End Function
 
     ''' <summary>
-    ''' The report to print: with two formats the user picks one, else the first.
+    ''' The report parameters prtp1-3 (company, user) and the report to print (ChooseRep).
     ''' </summary>
     Friend Overridable Function oPrtData(Optional ByVal intStart As Integer = 10) As Boolean
         pubShareHash("prtp1") = readValue(getFieldValue("tbsystyp", "val", " where kind=N'公司名称'"), ShowTyp)
@@ -276,7 +282,7 @@ Partial Public Class ufrmFindOne
                 cmd.Parameters.AddWithValue(flds(i), values(i))
             End If
         Next
-        cmd.CommandText = fieldstr & " where " & returnStr(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim) & "=" & Val(Me.lbSysbh.Text)
+        cmd.CommandText = fieldstr & " where " & KeyName() & "=" & Val(Me.lbSysbh.Text)
         cmd.ExecuteNonQuery()
         cmd = New OleDbCommand("insert into tbsysevent (bh,shtyp,dat,empno,empnam,eventstr,sysbh,myadvice) values(?,?,?,?,?,?,?,?)", pubConn)
         For Each v As Object In {Val(myhashTab("BH")), "[处理->" & item.Text.Trim & "]", datTmp, pubEmpNo, pubEmpNam, "执行本笔资料的处理操作", Val(Me.lbSysbh.Text), "同意"}
