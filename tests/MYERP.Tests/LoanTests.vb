@@ -61,7 +61,7 @@ Public Class LoanTests
     End Sub
 
     <Fact>
-    Public Sub SignIsRefusedOverTheLimitWithRuleTwoAndWithoutAnAccount()
+    Public Sub SignFollowsTheLimitRulesThePeriodAndTheAccounts()
         Exec("insert into TBYSJK (EMPID,YER,ZJLB,ISJ,QRZT) values (7,'202612',N'定额备用金借款',800,N'已确认')")
         Dim sysbh As String = NewLoan("500")
         Sign("A", DialogResult.OK, DialogResult.OK)
@@ -84,6 +84,13 @@ Public Class LoanTests
         Exec("update TBYSMONEY set E5=0 where HSTYP='B'; delete from TBYSMONEY where HSTYP='A'")
         Sign("A", DialogResult.OK)
         Assert.Equal("", getFieldValue("TBYSJK", "SHZT", " where SYSBH=" & sysbh))
+
+        Exec("update TBYSMONEY set E5=1; insert into TBYSMONEY (YER,EMPID,EMPNAM,HSTYP) values (202612,9,N'出纳','A')")
+        Sign("A", DialogResult.No, DialogResult.OK)
+        Assert.Equal("超额度提醒", Seen(0).Text)
+        Assert.Equal("", getFieldValue("TBYSJK", "SHZT", " where SYSBH=" & sysbh))
+        Sign("A", DialogResult.Yes, DialogResult.OK)
+        Assert.Equal("已审核", getFieldValue("TBYSJK", "SHZT", " where SYSBH=" & sysbh))
     End Sub
 
     <Fact>
