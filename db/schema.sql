@@ -250,6 +250,8 @@ d(SYSBH, LEV) as (
     union all
     select s.SYSBH, d.LEV + 1 from d join tbyssyskm s on s.EXP3 = d.SYSBH)
 select t.SYSBH, t.LEAF, d.LEV from t join d on d.SYSBH = t.SYSBH;
+-- Each subject's depth (0 at the top).
+create view vTbyssyskmlev as select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH;
 
 -- What the vouchers used of each subject's budget: JF - DF of their lines, by year and month;
 -- GZ 1 when the voucher is posted (过账).
@@ -274,7 +276,7 @@ with y as (
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 7 and 9), 0) DAT83,
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 10 and 12), 0) DAT84
     from tbyssyskm s left join tbyskind k on k.SYSID = s.TYPID
-        left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH)
+        left join vTbyssyskmlev lv on lv.SYSBH = s.SYSBH)
 select y.*, y.DAT02 + y.DAT05 - y.DAT11 DAT12, y.DAT15 - y.DAT11 DAT16, y.DAT81 + y.DAT82 DAT85, y.DAT83 + y.DAT84 DAT86, y.DAT13 WGZJE,
     case when y.DAT02 <> 0 then round(y.DAT11 * 100 / y.DAT02, 2) else 0 end DAT91,
     case when y.DAT02 <> 0 then round((y.DAT02 + y.DAT05 - y.DAT11) * 100 / y.DAT02, 2) else 0 end DAT92,
@@ -453,7 +455,7 @@ select t.LV, t.SKEY, case when t.LV = 0 then dm.DEPNAM else dg.DEPNAM end EXP1, 
     case when t.DAT02 + t.DAT11 <> 0 then round((t.DAT12 - t.DAT14) * 100 / (t.DAT02 + t.DAT11), 2) else 0 end DAT93,
     t.DAT12 - t.DAT14 WGZJE
 from t left join tbyssyskm s on s.SYSBH = t.EXP3 left join tbyskind k on k.SYSID = s.TYPID
-    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = t.EXP3
+    left join vTbyssyskmlev lv on lv.SYSBH = t.EXP3
     left join departments dm on dm.SYSID = t.BMID left join departments dg on dg.SYSID = t.G;
 -- 预算执行状况 (250080) and 报销状况 (250090): by item (level 0) or department level 1-5.
 create view vTbyssysxmyebY as select * from vTbysxmst_L where LV = 0;
@@ -503,12 +505,12 @@ select y.YER || '-' || s.SYSBH FKEY, y.YER Y, s.TYPID, k.TYPBH, k.TYPNAM, s.SYSB
     coalesce((select sum(m.JF - m.DF) from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID join vTbyssyskmtree t on t.LEAF = m.KMID
         where p.PZZ = 'S' and t.SYSBH = s.SYSBH and p.YER = y.YER), 0) ME1, 0 ME2
 from y join tbyssyskm s on s.SYSBH = y.SYSBH left join tbyskind k on k.SYSID = s.TYPID
-    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+    left join vTbyssyskmlev lv on lv.SYSBH = s.SYSBH;
 -- What its search looks in: each item under every subject above it.
 create view vTbysfund_S as
 select i.YER || '-' || t.SYSBH FKEY, i.YER Y, s.TYPID, i.HSWB, coalesce(lv.LEV, 0) TMP5, s.KMBH, s.KMMC
 from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 join tbyssyskm s on s.SYSBH = t.SYSBH
-    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+    left join vTbyssyskmlev lv on lv.SYSBH = s.SYSBH;
 
 insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, MASTDAT, ISBILL) values
     ('250070', N'资金预算汇总', 'FundBudgetSummaryForm', 'vTbysfund', 'vTbysfund', 'FKEY', 'FKEY', 'vTbysfund_S', 'KMBH', 'KMMC', '', ' order by Y, TYPBH, KMBH', 'Y', 'F'),
@@ -528,18 +530,18 @@ select y.YER || '-' || s.SYSBH YKEY, y.YER, s.TYPID, k.TYPBH, k.TYPNAM, s.SYSBH,
     coalesce((select sum(i.DAT02 + i.DAT11) from vTbysxmx i join vTbyssyskmtree t on t.LEAF = i.EXP3 where t.SYSBH = s.SYSBH and i.YER = y.YER), 0) DAT32,
     coalesce((select sum(c.AMT) from vTbysclaim c join vTbyssyskmtree t on t.LEAF = c.KMID where t.SYSBH = s.SYSBH and c.YER = cast(cast(y.YER as integer) - 1 as varchar)), 0) DAT33
 from y join tbyssyskm s on s.SYSBH = y.SYSBH left join tbyskind k on k.SYSID = s.TYPID
-    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+    left join vTbyssyskmlev lv on lv.SYSBH = s.SYSBH;
 -- What its search looks in: the budget periods and the claim months under every subject above.
 create view vTbysfeeY_S as
 select i.YER || '-' || t.SYSBH YKEY, i.DWRATE, i.HSWB, i.DWRATE YER, s.TYPID, coalesce(lv.LEV, 0) TMP5, s.KMBH, s.KMMC,
     (select sum(c.AMT) from vTbysclaim c where c.KMID = i.EXP3 and c.YER = i.YER) DAT31
 from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 join tbyssyskm s on s.SYSBH = t.SYSBH
-    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH
+    left join vTbyssyskmlev lv on lv.SYSBH = s.SYSBH
 union all
 select c.YER || '-' || t.SYSBH, c.YER || lpad(cast(c.M as varchar), 2, '0'), 'Y', c.YER || lpad(cast(c.M as varchar), 2, '0'), s.TYPID,
     coalesce(lv.LEV, 0), s.KMBH, s.KMMC, c.AMT
 from vTbysclaim c join vTbyssyskmtree t on t.LEAF = c.KMID join tbyssyskm s on s.SYSBH = t.SYSBH
-    left join (select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH) lv on lv.SYSBH = s.SYSBH;
+    left join vTbyssyskmlev lv on lv.SYSBH = s.SYSBH;
 
 insert into tbsysmod (BH, MODNAM, FRMNAM, MASTTAB, MGRDTAB, MASTKEY, CODENAM, SEARCHTABNAM, ZD1, ZD2, ZD3, ORDERPX, MASTDAT, ISBILL, DGRDDET1, T19, T20) values
     ('250110', N'备用金账户与还款结算', 'PettyCashSettlementForm', 'vTbysmoneyzh', 'vTbysmoneyzh', 'ITEMID', 'ITEMID', 'vTbysmoneyzh', 'EMPNAM', 'BMNAM', 'HSTYPNAM', ' order by HSTYP, BMID, EMPID', '', 'F', 'vTbysjsd', '', ''),

@@ -74,16 +74,11 @@ Friend Module TestDb
     ''' Chooses, in the next picker, the row whose column strColumn holds strValue.
     ''' </summary>
     Friend Sub Pick(ByVal strColumn As String, ByVal strValue As String)
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 Dim dlg As MYERP.ufrmShowtip = Application.OpenForms.OfType(Of MYERP.ufrmShowtip).LastOrDefault(Function(f) f.Modal)
-                                 If dlg Is Nothing Then Return
-                                 tmr.Stop()
-                                 dlg.dgvList.ClearSelection()
-                                 dlg.dgvList.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(strColumn).Value.ToString = strValue).Selected = True
-                                 dlg.btnOK.PerformClick()
-                             End Sub
-        tmr.Start()
+        OnDialog(Of MYERP.ufrmShowtip)(Sub(dlg)
+                                           dlg.dgvList.ClearSelection()
+                                           dlg.dgvList.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(strColumn).Value.ToString = strValue).Selected = True
+                                           dlg.btnOK.PerformClick()
+                                       End Sub)
     End Sub
 
     ''' <summary>
