@@ -41,15 +41,6 @@ Partial Public Class ufrmFindOne
         AddHandler tmsFindFirst.Click, AddressOf tmsFindFirst_Click
         AddHandler ExceptShowToolStripMenuItem.Click, AddressOf ExceptShowToolStripMenuItem_Click
         AddHandler dgvView.MouseUp, AddressOf GridMouseUp
-        For Each tag As String In "ABCDEFGH"
-            Dim item As New System.Windows.Forms.ToolStripMenuItem With {.Tag = tag}
-            If "ABCD".Contains(tag) Then
-                AddHandler item.Click, AddressOf EHandlerSH
-            Else
-                AddHandler item.Click, AddressOf EHandlerSH2
-            End If
-            cmsPop.Items.Add(item)
-        Next
     End Sub
 
     <System.Diagnostics.DebuggerStepThrough()> _
@@ -130,15 +121,23 @@ Partial Public Class ufrmFindOne
     End Sub
 
     ''' <summary>
-    ''' Before the subclass's Load: the module's keys, the adapter's commands on the connection, the
-    ''' sign handlers of the step boxes, oInitData and a first fill of the list.
+    ''' Before the subclass's Load: the module's keys, the sign/undo items A-H of the steps that the
+    ''' module configures, the adapter's commands on the connection, the sign handlers of the step
+    ''' boxes, oInitData and a first fill of the list.
     ''' </summary>
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
         ModInit(readValue(Me.Tag, "").Trim, myhashTab)
         Me.Text = myhashTab("MODNAM")
-        For Each item As System.Windows.Forms.ToolStripItem In cmsPop.Items
-            Dim n As Integer = "ABCDEFGH".IndexOf(item.Tag.ToString) Mod 4 + 1
-            item.Text = returnStr("ABCD".Contains(item.Tag.ToString), "", "撤消") & myhashTab("HJ" & n & "_JSZT")
+        For Each tag As String In "ABCDEFGH"
+            Dim n As Integer = "ABCDEFGH".IndexOf(tag) Mod 4 + 1
+            If readValue(myhashTab("HJ" & n & "_INSSTAFIED"), "").Trim = "" Then Continue For
+            Dim item As New System.Windows.Forms.ToolStripMenuItem(returnStr("ABCD".Contains(tag), "", "撤消") & myhashTab("HJ" & n & "_JSZT").ToString) With {.Tag = tag}
+            If "ABCD".Contains(tag) Then
+                AddHandler item.Click, AddressOf EHandlerSH
+            Else
+                AddHandler item.Click, AddressOf EHandlerSH2
+            End If
+            cmsPop.Items.Add(item)
         Next
         For Each gh As Control In {edtForm.HJ1_GH, edtForm.HJ2_GH, edtForm.HJ3_GH, edtForm.HJ4_GH}
             If gh IsNot Nothing Then AddHandler gh.TextChanged, AddressOf PHandler
@@ -203,7 +202,10 @@ Partial Public Class ufrmFindOne
             Next
             drw(KeyName()) = DBNull.Value
         End If
+        ' Adding the row must not push the previous record back into the cleared boxes.
+        bsMain.SuspendBinding()
         tbl.Rows.Add(drw)
+        bsMain.ResumeBinding()
         bsMain.Position = bsMain.Count - 1
         tabEdit.SelectedTab = tabMain
         Return True

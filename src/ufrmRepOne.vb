@@ -166,6 +166,9 @@ Public Class ufrmRepOne
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         Me.Validate()
+        ' Mono does not implement Validate: the grid's pending edit is ended here as well.
+        dgvView.EndEdit()
+        BindingContext(dgvView.DataSource).EndCurrentEdit()
         oSavData()
     End Sub
 

@@ -162,11 +162,13 @@ Namespace Global.MicoLibrary
         End Sub
 
         ''' <summary>
-        ''' Empties the input controls inside conTmp (none when it is Nothing).
+        ''' Empties the input controls inside conTmp (none when it is Nothing); a combo loses its
+        ''' choice too, so that a form's own default takes again.
         ''' </summary>
         Public Sub ClearControl(ByVal conTmp As Control)
             If conTmp Is Nothing Then Exit Sub
             For Each ctl As Control In conTmp.Controls
+                If TypeOf ctl Is ComboBox Then CType(ctl, ComboBox).SelectedIndex = -1
                 If TypeOf ctl Is TextBox Or TypeOf ctl Is ComboBox Then ctl.Text = ""
                 If TypeOf ctl Is CheckBox Then CType(ctl, CheckBox).Checked = False
                 If TypeOf ctl Is PictureBox Then CType(ctl, PictureBox).Image = Nothing

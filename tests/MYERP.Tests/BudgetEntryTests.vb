@@ -24,8 +24,10 @@ Public Class BudgetEntryTests
 
         Dim row As DataGridViewRow = frm.dgvView.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("SYSBH").Value = 31)
         row.Cells("DAT02").Value = 150D
-        row.Cells("DAT35").Value = 20D
         Assert.Equal(150D, CDec(row.Cells("DAT04").Value))
+        frm.dgvView.CurrentCell = row.Cells("DAT35")
+        frm.dgvView.BeginEdit(True)
+        frm.dgvView.EditingControl.Text = "20"
         frm.Button1.PerformClick()
         Assert.Equal("150.00", getFieldValue("tbyssysxm", "DAT02", " where SYSBH=31"))
         Assert.Equal("20.00", getFieldValue("tbyssysxm", "DAT35", " where SYSBH=31"))

@@ -42,6 +42,7 @@ Public Class LoanTests
         Assert.Equal(0, frm.dgvView.Rows.Count)
         frm.tmsFindFirst.PerformClick()
         Assert.Equal(1, frm.dgvView.Rows.Count)
+        Assert.Equal({"已审核", "已确认", "已批准", "撤消已审核", "撤消已确认", "撤消已批准"}, frm.cmsPop.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray)
 
         Sign("A", DialogResult.OK)
         Assert.Equal("已审核", getFieldValue("TBYSJK", "SHZT", " where SYSBH=" & sysbh))

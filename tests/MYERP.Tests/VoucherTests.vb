@@ -69,7 +69,7 @@ Public Class VoucherTests
         view.Close()
 
         frm.tsbNew.PerformClick()
-        Assert.Equal("2", frm.txtPZXH.Text)
+        Assert.Equal({"2", "Z"}, {frm.txtPZXH.Text, frm.cmbPZZ.Text})
     End Sub
 
     <Fact>
