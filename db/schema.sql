@@ -253,15 +253,17 @@ select t.SYSBH, t.LEAF, d.LEV from t join d on d.SYSBH = t.SYSBH;
 -- Each subject's depth (0 at the top).
 create view vTbyssyskmlev as select SYSBH, max(LEV) LEV from vTbyssyskmtree group by SYSBH;
 
--- What the vouchers used of each subject's budget: JF - DF of their lines, by year and month;
--- GZ 1 when the voucher is posted (过账).
+-- What the vouchers did to each subject's budget: JF - DF of their lines, by year and month, as
+-- used (USED, expense claims PZZ Z) or as added to the budget (ADJ, adjustments PZZ S); GZ 1 when
+-- the voucher is posted (过账).
 create view vTbyspzused as
-select m.KMID, p.YER, p.YUE, case when p.GZZT = N'已过账' then 1 else 0 end GZ, m.JF - m.DF USED
+select m.KMID, p.YER, p.YUE, case when p.GZZT = N'已过账' then 1 else 0 end GZ,
+    case when p.PZZ = 'S' then 0 else m.JF - m.DF end USED, case when p.PZZ = 'S' then m.JF - m.DF else 0 end ADJ
 from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID;
 
 -- 预算科目余额总表: each subject with its opening figures (DAT01-DAT06), what its subtree used
 -- (DAT11), the remainder (DAT12), unposted and posted use (DAT13, DAT14 = WGZJE and posted), the
--- items' budget (DAT15) and its remainder (DAT16), use by quarter (DAT81-DAT84) and half year
+-- items' budget with the adjustments (DAT15) and its remainder (DAT16), use by quarter (DAT81-DAT84) and half year
 -- (DAT85, DAT86), and the rates of use, remainder and unposted use (DAT91-DAT93, in %).
 create view vTbyssyskmye as
 with y as (
@@ -270,7 +272,8 @@ with y as (
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER), 0) DAT11,
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and u.GZ = 0), 0) DAT13,
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and u.GZ = 1), 0) DAT14,
-        coalesce((select sum(i.DAT02) from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 where t.SYSBH = s.SYSBH and i.YER = s.YER), 0) DAT15,
+        coalesce((select sum(i.DAT02) from tbyssysxm i join vTbyssyskmtree t on t.LEAF = i.EXP3 where t.SYSBH = s.SYSBH and i.YER = s.YER), 0)
+            + coalesce((select sum(u.ADJ) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER), 0) DAT15,
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 1 and 3), 0) DAT81,
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 4 and 6), 0) DAT82,
         coalesce((select sum(u.USED) from vTbyspzused u join vTbyssyskmtree t on t.LEAF = u.KMID where t.SYSBH = s.SYSBH and u.YER = s.YER and cast(u.YUE as integer) between 7 and 9), 0) DAT83,

@@ -197,12 +197,15 @@ Partial Class ufrmYssystz
         'adtMain: tbyssyspz
         '
         Me.OleDbCommand1.CommandText = "SELECT * FROM tbyssyspz"
-        Me.OleDbCommand2.CommandText = "INSERT INTO tbyssyspz (BILLNO, PZRQ, YWRQ, YER, YUE, PZZ, PZXH, FJS, EMPNO, EMPNAM, ZY, JFE, XX, DX, EXP01, ZDRGH, ZDRNAM, ZDRDAT) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?); SELECT * FROM tbyssyspz WHERE (SYSBH = SCOPE_IDENTITY())"
+        Me.OleDbCommand2.CommandText = "INSERT INTO tbyssyspz (BILLNO, PZRQ, YWRQ, YER, YUE, PZZ, PZXH, FJS, EMPNO, EMPNAM, ZY, JFE, XX, DX, EXP01, ZDRGH, ZDRNAM, ZDRDAT, SHZT, FHZT, GZZT) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?); SELECT * FROM tbyssyspz WHERE (SYSBH = SCOPE_IDENTITY())"
         Me.OleDbCommand3.CommandText = "UPDATE tbyssyspz SET BILLNO = ?, PZRQ = ?, YWRQ = ?, YER = ?, YUE = ?, PZZ = ?, PZXH = ?, FJS = ?, EMPNO = ?, EMPNAM = ?, ZY = ?, JFE = ?, XX = ?, DX = ?, EXP01 = ?, ZDRGH = ?, ZDRNAM = ?, ZDRDAT = ? WHERE (SYSBH = ?)"
         Me.OleDbCommand4.CommandText = "DELETE FROM tbyssyspz WHERE (SYSBH = ?)"
         For Each col As String In {"BILLNO", "PZRQ", "YWRQ", "YER", "YUE", "PZZ", "PZXH", "FJS", "EMPNO", "EMPNAM", "ZY", "JFE", "XX", "DX", "EXP01", "ZDRGH", "ZDRNAM", "ZDRDAT"}
             Me.OleDbCommand2.Parameters.Add(New System.Data.OleDb.OleDbParameter(col, System.Data.OleDb.OleDbType.VarWChar, 0, col))
             Me.OleDbCommand3.Parameters.Add(New System.Data.OleDb.OleDbParameter(col, System.Data.OleDb.OleDbType.VarWChar, 0, col))
+        Next
+        For Each col As String In {"SHZT", "FHZT", "GZZT"}
+            Me.OleDbCommand2.Parameters.Add(New System.Data.OleDb.OleDbParameter(col, System.Data.OleDb.OleDbType.VarWChar, 0, col))
         Next
         Me.OleDbCommand3.Parameters.Add(New System.Data.OleDb.OleDbParameter("Original_SYSBH", System.Data.OleDb.OleDbType.BigInt, 8, System.Data.ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "SYSBH", System.Data.DataRowVersion.Original, Nothing))
         Me.OleDbCommand4.Parameters.Add(New System.Data.OleDb.OleDbParameter("Original_SYSBH", System.Data.OleDb.OleDbType.BigInt, 8, System.Data.ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "SYSBH", System.Data.DataRowVersion.Original, Nothing))

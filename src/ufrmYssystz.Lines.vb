@@ -7,11 +7,12 @@ Partial Public Class ufrmYssystz
     Private editRow As DataRow
 
     ''' <summary>
-    ''' The row the user chooses in the picker over strTable, or Nothing.
+    ''' The row the user chooses in the picker over strTable, or Nothing; the picker opens on the
+    ''' rows that hold strFilter (what was typed in the box).
     ''' </summary>
-    Private Function Lookup(ByVal strFields As String, ByVal strWhere As String, ByVal strOrder As String, ByVal strTable As String) As DataGridViewRow
+    Private Function Lookup(ByVal strFields As String, ByVal strWhere As String, ByVal strOrder As String, ByVal strTable As String, Optional ByVal strFilter As String = "") As DataGridViewRow
         Dim aForm As New ufrmShowtip
-        aForm.thisCheck = False : aForm.thisImport = True : aForm.thisCondition = True : aForm.thisFilter = ""
+        aForm.thisCheck = False : aForm.thisImport = True : aForm.thisCondition = True : aForm.thisFilter = strFilter.Trim
         aForm.thisSql(strFields, strWhere, strOrder) = strTable
         aForm.Tag = Me.Tag : pubTempHash2.Clear() : aForm.ShowDialog()
         Lookup = Nothing
@@ -33,13 +34,13 @@ Partial Public Class ufrmYssystz
 
     Private Sub txt1KMBH_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1KMBH.DoubleClick
         Dim drw As DataGridViewRow = Lookup("KMBH 编号,KMMC 预算科目,SYSBH,MEMO 科目全称,(case when isnull(ISQMTH,0)=1 then 'T' else 'F' end) 部门对象", _
-            "(SYSBH not in (select isnull(EXP3,0) from tbyssyskm))", "order by KMBH", "tbyssyskm")
+            "(SYSBH not in (select isnull(EXP3,0) from tbyssyskm))", "order by KMBH", "tbyssyskm", txt1KMBH.Text)
         Pick(drw, {txt1KMBH, txt1KMMC, txt1KMID, SubjectFullNameBox, SubjectTypeBox})
         BudgetFigures()
     End Sub
 
     Private Sub txt1KMBH1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1KMBH1.DoubleClick
-        Pick(Lookup("KMBH 编号,KMMC 预算科目,SYSBH", "(SYSBH not in (select isnull(EXP3,0) from tbyssyskm))", "order by KMBH", "tbyssyskm"), {txt1KMBH1, txt1KMMC1, txt1KMID1})
+        Pick(Lookup("KMBH 编号,KMMC 预算科目,SYSBH", "(SYSBH not in (select isnull(EXP3,0) from tbyssyskm))", "order by KMBH", "tbyssyskm", txt1KMBH1.Text), {txt1KMBH1, txt1KMMC1, txt1KMID1})
     End Sub
 
     Private Sub txt1BMBH_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1BMBH.DoubleClick, txt1BMMC.DoubleClick
@@ -53,7 +54,7 @@ Partial Public Class ufrmYssystz
     End Sub
 
     Private Sub txt1GSBH_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1GSBH.DoubleClick
-        Pick(Lookup("BH 编号,MC 供商,SYSID", "", "order by BH", "tbgys"), {txt1GSBH, txt1GSMC, txt1GSID})
+        Pick(Lookup("BH 编号,MC 供商,SYSID", "", "order by BH", "tbgys", txt1GSBH.Text), {txt1GSBH, txt1GSMC, txt1GSID})
     End Sub
 
     Private Sub txt1CKBH_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1CKBH.DoubleClick, txt1CKMC.DoubleClick
@@ -61,11 +62,11 @@ Partial Public Class ufrmYssystz
     End Sub
 
     Private Sub txt1WLNO_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1WLNO.DoubleClick
-        Pick(Lookup("BH 编号,MC 物料,SYSID,DW 单位,DJ 单价", "", "order by BH", "tbwl"), {txt1WLNO, txt1WLNAM, txt1WLID, txt1DW, txt1DJ})
+        Pick(Lookup("BH 编号,MC 物料,SYSID,DW 单位,DJ 单价", "", "order by BH", "tbwl", txt1WLNO.Text), {txt1WLNO, txt1WLNAM, txt1WLID, txt1DW, txt1DJ})
     End Sub
 
     Private Sub txtEMPNO_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEMPNO.DoubleClick
-        Pick(Lookup("EMPNO 工号,EMPNAM 姓名", "", "order by EMPNO", "employees"), {txtEMPNO, txtEMPNAM})
+        Pick(Lookup("EMPNO 工号,EMPNAM 姓名", "", "order by EMPNO", "employees", txtEMPNO.Text), {txtEMPNO, txtEMPNAM})
     End Sub
 
     ''' <summary>
@@ -112,7 +113,8 @@ Partial Public Class ufrmYssystz
 
     ''' <summary>
     ''' The budget of the line's subject for its department or person in the voucher's period, what
-    ''' the claims used of it, what is left, and what is left after this line.
+    ''' the claims used of it, what is left, and what is left after this line (a claim's debit uses
+    ''' the budget, an adjustment's debit adds to it).
     ''' </summary>
     Private Sub BudgetFigures()
         Dim cmd As New OleDbCommand("select sum(DAT02+DAT11),sum(DAT12) from vTbysxmx where EXP3=? and DAT07N in (?,?) and pz_in_period(?,?,DWRATE)", pubConn)
@@ -124,7 +126,7 @@ Partial Public Class ufrmYssystz
         txt1YSJE.Text = Val(readValue(rd.GetValue(0), "")) : txt1YGZE.Text = Val(readValue(rd.GetValue(1), ""))
         rd.Close()
         txt1SYYS.Text = Val(txt1YSJE.Text) - Val(txt1YGZE.Text)
-        txt1SYYZ.Text = Val(txt1SYYS.Text) - Val(txt1JF.Text) + Val(txt1DF.Text)
+        txt1SYYZ.Text = Val(txt1SYYS.Text) + IIf(myhashTab("BH") = "250021", -1, 1) * (Val(txt1JF.Text) - Val(txt1DF.Text))
     End Sub
 
     ''' <summary>
@@ -146,7 +148,7 @@ Partial Public Class ufrmYssystz
 
     ''' <summary>
     ''' 插入: the editor's line into the voucher (or back into the line being edited); a line needs a
-    ''' subject and an amount.
+    ''' subject and an amount. A blank number is 0, a blank rate 1.
     ''' </summary>
     Private Sub btnIns_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnIns.Click
         If Val(txt1KMID.Text) = 0 Or (Val(txt1JF.Text) = 0 And Val(txt1DF.Text) = 0) Then
@@ -157,7 +159,7 @@ Partial Public Class ufrmYssystz
         Dim drw As DataRow = If(editRow, tbl.NewRow)
         Dim f As Object(,) = LineFields()
         For i As Integer = 0 To f.GetUpperBound(0)
-            drw(f(i, 0)) = returnStr(f(i, 1).Text.Trim = "" And tbl.Columns(f(i, 0)).DataType IsNot GetType(String), "0", f(i, 1).Text.Trim)
+            drw(f(i, 0)) = returnStr(f(i, 1).Text.Trim = "" And tbl.Columns(f(i, 0)).DataType IsNot GetType(String), returnStr(f(i, 0) = "HL", "1", "0"), f(i, 1).Text.Trim)
         Next
         If editRow Is Nothing Then tbl.Rows.Add(drw)
         Totals()
@@ -217,7 +219,7 @@ Partial Public Class ufrmYssystz
     ''' Clears the other subject (of an adjustment) and its customer.
     ''' </summary>
     Private Sub btnClsone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClsone.Click
-        txt1KMBH1.Text = "" : CustomerCodeBox.Text = "" : CustomerNameBox.Text = "" : txt1KHID1.Text = "0"
+        txt1KMBH1.Text = "" : CustomerCodeBox2.Text = "" : CustomerNameBox2.Text = "" : txt1KHID1.Text = "0"
     End Sub
 
     Private Sub dgvMain_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvMain.CellFormatting

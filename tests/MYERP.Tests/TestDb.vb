@@ -122,6 +122,13 @@ Friend Module TestDb
     End Sub
 
     ''' <summary>
+    ''' Presses a key in a control, as the user does.
+    ''' </summary>
+    Friend Sub PressKey(ByVal ctl As Control, ByVal key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(key)})
+    End Sub
+
+    ''' <summary>
     ''' Departments on two levels, an employee, subjects, budget items and claims for the reports.
     ''' </summary>
     Friend Sub BudgetData()

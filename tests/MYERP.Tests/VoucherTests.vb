@@ -53,8 +53,8 @@ Public Class VoucherTests
 
         frm.tsbSave.PerformClick()
         Dim sysbh As String = frm.lbSysbh.Text
-        Assert.Equal("张三|1134.50|壹仟壹佰叁拾肆元伍角", getFieldValue("tbyssyspz", "EMPNAM||'|'||XX||'|'||DX", " where SYSBH=" & sysbh))
-        Assert.Equal("234.50,900.00", getFieldValue("tbyssyspzmx", "string_agg(cast(JF as varchar),',' order by JF)", " where PZID=" & sysbh))
+        Assert.Equal("张三|1134.50|壹仟壹佰叁拾肆元伍角|未审核|未复核|未过账", getFieldValue("tbyssyspz", "EMPNAM||'|'||XX||'|'||DX||'|'||SHZT||'|'||FHZT||'|'||GZZT", " where SYSBH=" & sysbh))
+        Assert.Equal("234.50/1.0000,900.00/1.0000", getFieldValue("tbyssyspzmx", "string_agg(cast(JF as varchar)||'/'||HL,',' order by JF)", " where PZID=" & sysbh))
 
         Answer(DialogResult.OK)
         frm.edtForm.ChkData(frm.tsMain)
@@ -89,10 +89,36 @@ Public Class VoucherTests
     End Sub
 
     <Fact>
-    Public Sub BudgetAdjustmentTakesItsGroupAndSummaries()
+    Public Sub TypedCodeOpensThePickerOnItAndClearingTheOtherSide()
+        frm.tsbNew.PerformClick()
+        frm.txtEMPNO.Text = "B007"
+        OnDialog(Of MYERP.ufrmShowtip)(Sub(d) d.btnOK.PerformClick())
+        PressKey(frm.txtEMPNO, Keys.Enter)
+        Assert.Equal("张三", frm.txtEMPNAM.Text)
+
+        frm.CustomerCodeBox.Text = "C1" : frm.txt1KMBH1.Text = "6602" : frm.CustomerCodeBox2.Text = "C2" : frm.CustomerNameBox2.Text = "客户二"
+        frm.btnClsone.PerformClick()
+        Assert.Equal({"C1", "", "", ""}, {frm.CustomerCodeBox.Text, frm.txt1KMBH1.Text, frm.CustomerCodeBox2.Text, frm.CustomerNameBox2.Text})
+    End Sub
+
+    <Fact>
+    Public Sub BudgetAdjustmentRaisesTheBudgetAndIsNotCountedAsUsed()
         Dim adj As MYERP.ufrmYssystz = OpenModule("250022")
         adj.tsbNew.PerformClick()
         Assert.Equal("S", adj.cmbPZZ.Text)
         Assert.Equal({"预算追加", "预算调减"}, adj.SummaryCombo.Items.Cast(Of Object).Select(Function(o) o.ToString).ToArray)
+        Pick("编号", "660101")
+        ClickOn(adj.txt1KMBH, "OnDoubleClick")
+        Pick("编号", "D10")
+        ClickOn(adj.txt1BMBH, "OnDoubleClick")
+        adj.txt1JF.Text = "500"
+        adj.btnJS.PerformClick()
+        Assert.Equal({"400", "900"}, {adj.txt1SYYS.Text, adj.txt1SYYZ.Text})
+        adj.btnIns.PerformClick()
+        adj.tsbSave.PerformClick()
+
+        Dim rep As MYERP.BudgetAccountBalanceForm = OpenModule("250040")
+        Dim row As DataRow = rep.DsMain.Tables("vTbyssyskmye").Select("KMBH='660101'").Single
+        Assert.Equal({1000D, 0D}, {CDec(row("DAT15")), CDec(row("DAT11"))})
     End Sub
 End Class
