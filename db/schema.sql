@@ -10,6 +10,10 @@ set check_function_bodies = off;
 -- SQL Server's isnull(a,b) and + on text.
 create function isnull(anycompatible, anycompatible) returns anycompatible
     language sql immutable as 'select coalesce($1, $2)';
+-- isnull of a text column and a number, as in isnull(HSTYP,0)='C': the number as text; the
+-- text pair keeps isnull(text,'') on text.
+create function isnull(text, integer) returns text language sql immutable as 'select coalesce($1, $2::text)';
+create function isnull(text, text) returns text language sql immutable as 'select coalesce($1, $2)';
 create operator + (leftarg = text, rightarg = text, function = textcat);
 
 -- The modules of the main menu: one row a module, one column a key that ModInit hands the form.

@@ -361,7 +361,7 @@ Public Class BudgetFundSummaryForm
         End If
     End Sub
 
-    Private Sub udDept_Click(sender As Object, e As System.EventArgs) Handles udDept.Click
+    Private Sub udDept_Click(sender As Object, e As System.EventArgs) Handles udDept.Click, udDept.ValueChanged
 
         Dim oCmd As OleDb.OleDbCommand, strSQL As String
         Dim i As Integer = 0

@@ -533,7 +533,7 @@ Public Class BudgetStatusForm
         End If
     End Sub
 
-    Private Sub udDept_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles udDept.Click
+    Private Sub udDept_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles udDept.Click, udDept.ValueChanged
         Dim intX As Int32 = 0
         Dim strTmp As String = ""
         ' The rebuild runs only when the lookup returns a non-empty NAMSTR. That requires a

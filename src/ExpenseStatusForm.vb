@@ -480,7 +480,7 @@ Public Class ExpenseStatusForm
         End If
     End Sub
 
-    Private Sub udDept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udDept.Click
+    Private Sub udDept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udDept.Click, udDept.ValueChanged
         Dim strSQL As String, objComm As OleDbCommand
         Dim objDataRow As DataRow
         Dim ePar As Integer = 0

@@ -195,7 +195,7 @@ Public Class FundBudgetSummaryForm
         dRow("JDBH") = 0
         dRow("SHJG") = 0
 
-        dRow("DAT02") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT02)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT31)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & LevelNumeric.Value & ") and (PSYSBH>0))"), ""))
+        dRow("DAT02") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT02)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT02)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & LevelNumeric.Value & ") and (PSYSBH>0))"), ""))
 
         dRow("DATH") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DATH)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DATH)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & LevelNumeric.Value & ") and (PSYSBH>0))"), ""))
         dRow("DATT") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DATT)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DATT)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & LevelNumeric.Value & ") and (PSYSBH>0))"), ""))

@@ -2,8 +2,9 @@ Imports System.Data.OleDb
 Imports MicoLibrary.sysUtils
 
 ''' <summary>
-''' A petty-cash account: vISNEW 0 opens one for an employee in the current period, 1 changes the
-''' limit (E4) and rule (E5) of account vITEMID, 2 closes it (FREOK). DialogResult OK when done.
+''' A petty-cash account: vISNEW 0 opens one for an employee in the current period (one open
+''' account a person, one open cashier account), 1 changes the limit (E4) and rule (E5) of account
+''' vITEMID, 2 closes it (FREOK). DialogResult OK when done.
 ''' </summary>
 Public Class ufrmAdduser
     Inherits Form
@@ -76,6 +77,15 @@ Public Class ufrmAdduser
                 MessageBox.Show(readValue("请选择员工和账户类别！", ShowTyp))
                 Exit Sub
             End If
+            ' One open account a person, and one open cashier account (A).
+            cmd.CommandText = "select count(*) from TBYSMONEY m left join employees e on e.SYSID=m.EMPID where isnull(m.FREOK,0)=0 and (e.EMPNO=? or (m.HSTYP='A' and ?='A'))"
+            cmd.Parameters.AddWithValue("empno", txtEMPNO.Text.Trim)
+            cmd.Parameters.AddWithValue("hstyp", "ABC".Substring(cmbHSTYP.SelectedIndex, 1))
+            If cmd.ExecuteScalar() > 0 Then
+                MessageBox.Show(readValue("每人只能开通一个账户，出纳账户只能开通一个！", ShowTyp))
+                Exit Sub
+            End If
+            cmd.Parameters.Clear()
             cmd.CommandText = "insert into TBYSMONEY (YER,BMID,BMNAM,EMPID,EMPNAM,HSTYP,E4,E5) select ?,d.SYSID,d.DEPNAM,e.SYSID,e.EMPNAM,?,?,? from employees e left join departments d on d.SYSID=e.DEPID where e.EMPNO=?"
             cmd.Parameters.AddWithValue("yer", CInt(readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnownian'"), "") & readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnowyue'"), "")))
             cmd.Parameters.AddWithValue("hstyp", "ABC".Substring(cmbHSTYP.SelectedIndex, 1))

@@ -98,7 +98,6 @@ Public Class BudgetEntryTests
         frm.dat1.Value = New Date(2026, 1, 1) : frm.dat2.Value = New Date(2026, 1, 1)
 
         frm.udDept.Value = 1
-        ClickOn(frm.udDept)
         Assert.Equal("100", getFieldValue("tbysdept", "C1", " where SYSID=101 and SUBID=101"))
         frm.btnFind.PerformClick()
         Dim rows As DataRow() = tbl.Select("EXP2<>'合计(∑)'", "EXP2")

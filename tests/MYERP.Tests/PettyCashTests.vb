@@ -97,6 +97,44 @@ Public Class PettyCashTests
         Assert.Equal("0", getFieldValue("TBYSJSD", "count(*)", "where 1=1"))
     End Sub
 
+    ' Opening an account that the rules refuse: the message, and the dialog left with 取消.
+    Private Function Refused(ByVal strEmpNo As String, ByVal intKind As Integer) As String
+        OnDialog(Of MYERP.ufrmAdduser)(Sub(d)
+                                           d.txtEMPNO.Text = strEmpNo
+                                           d.cmbHSTYP.SelectedIndex = intKind
+                                           Answer(DialogResult.OK)
+                                           Seen.Add(d)
+                                           d.btnOK.PerformClick()
+                                           d.btnCancel.PerformClick()
+                                       End Sub)
+        frm.btnAdd.PerformClick()
+        Return MessageText(Seen.Last)
+    End Function
+
+    <Fact>
+    Public Sub AccountKindsInTheTreeAndOneOpenAccountAPersonAndOneCashier()
+        OpenAccount()
+        frm.AccountRadio.PerformClick()
+        Dim Names As Func(Of Integer, String()) = Function(intKind)
+                                                      frm.tvData.SelectedNode = frm.tvData.Nodes(0).Nodes(intKind)
+                                                      Return frm.dgvView.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("EMPNAM").Value.ToString).Where(Function(n) n <> "∑").ToArray
+                                                  End Function
+        Assert.Equal({"张三"}, Names(1))
+        Assert.Empty(Names(2))
+
+        Assert.StartsWith("每人只能开通一个账户", Refused("B007", 2))
+        Assert.Equal("1", getFieldValue("TBYSMONEY", "count(*)", "where EMPID=102"))
+        Exec("insert into employees (SYSID,EMPNO,EMPNAM,DEPID) values (103,'B008',N'李四',101)")
+        OnDialog(Of MYERP.ufrmAdduser)(Sub(d)
+                                           d.txtEMPNO.Text = "B008"
+                                           d.cmbHSTYP.SelectedIndex = 0
+                                           d.btnOK.PerformClick()
+                                       End Sub)
+        frm.btnAdd.PerformClick()
+        Assert.StartsWith("每人只能开通一个账户", Refused("A001", 0))
+        Assert.Equal("1", getFieldValue("TBYSMONEY", "count(*)", "where HSTYP='A'"))
+    End Sub
+
     <Fact>
     Public Sub YearlyExpenseSummaryByKindAndSubject()
         Exec("insert into tbyssyspz (SYSBH,PZRQ,YER,YUE,PZZ,PZXH) values (44,'2025-06-01','2025','06','Z',1);" &

@@ -64,7 +64,6 @@ Public Class StatusTests
         Assert.Equal({"31", "32"}, Column(frm, "SYSBH", "KMBH<>'∑'"))
 
         frm.udDept.Value = 1
-        ClickOn(frm.udDept)
         frm.btnFind.PerformClick()
         Dim tbl As DataTable = frm.edtForm.Mainds.Tables(0)
         Assert.Equal({"办公费:300.00", "国内差旅:500.00"}, tbl.Select("KMBH<>'∑'", "EXP2").Select(Function(r) r("EXP2") & ":" & r("DAT02")).ToArray)
@@ -101,7 +100,7 @@ Public Class StatusTests
         Assert.Equal({"6601:500.00:60.00:50.00", "660101:500.00:60.00:50.00", "6602:300.00:350.00:0"},
                      tbl.Select("KMMC<>'合计:'", "KMBH").Select(Function(r) r("KMBH") & ":" & r("MC1") & ":" & r("MC2") & ":" & r("ME1")).ToArray)
         Dim total As DataRow = tbl.Select("KMMC='合计:'").Single
-        Assert.Equal({800D, 410D}, {total("MC1"), total("MC2")}.Cast(Of Decimal).ToArray)
+        Assert.Equal({800D, 410D, 800D}, {total("MC1"), total("MC2"), total("DAT02")}.Cast(Of Decimal).ToArray)
         frm.LevelNumeric.Value = 1
         frm.btnFind.PerformClick()
         Assert.Equal({"6601", "6602"}, Column(frm, "KMBH", "KMMC<>'合计:'"))

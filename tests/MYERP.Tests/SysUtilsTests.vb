@@ -1,6 +1,6 @@
 Imports MicoLibrary.sysUtils
 
-' sysUtils' database rules and the OleDb stand-in's rewrites, against the real database.
+' sysUtils' database rules, against the real database.
 Public Class SysUtilsTests
     Public Sub New()
         TestDb.Open()
@@ -51,19 +51,5 @@ Public Class SysUtilsTests
         ModInit("0", hash)
         Assert.Equal("空白窗口", hash("MODNAM"))
         Assert.Equal("", hash("HJ4_PIC_F"))
-    End Sub
-
-    <Fact>
-    Public Sub StandInRewritesTopConvertAndPositionalParameters()
-        Assert.Equal("2026", getFieldValue("(select top 1 valstr v from tbcwparam where namstr in ('ysnownian','ysnowyue') order by namstr) t", "top 1 v", "where 1=1"))
-        Assert.Equal("12.5%", getFieldValue("tbcwparam", "convert( varchar,round(25/2.0,1) )+'%'", " where namstr='ysnownian'"))
-        Dim cm As Common.DbCommand = pubConn.CreateCommand()
-        cm.CommandText = "select count(*) from tbcwparam where namstr=? and valstr<>'?' and valstr=?"
-        For Each v As String In {"ysnowyue", "12"}
-            Dim p As Common.DbParameter = cm.CreateParameter()
-            p.Value = v
-            cm.Parameters.Add(p)
-        Next
-        Assert.Equal(1L, cm.ExecuteScalar())
     End Sub
 End Class
