@@ -267,8 +267,9 @@ from tbyssyspzmx m join tbyssyspz p on p.SYSBH = m.PZID;
 
 -- 预算科目余额总表: each subject with its opening figures (DAT01-DAT06), what its subtree used
 -- (DAT11), the remainder (DAT12), unposted and posted use (DAT13, DAT14 = WGZJE and posted), the
--- items' budget with the adjustments (DAT15) and its remainder (DAT16), use by quarter (DAT81-DAT84) and half year
--- (DAT85, DAT86), and the rates of use, remainder and unposted use (DAT91-DAT93, in %).
+-- items' budget with the adjustments (DAT15) and its remainder (DAT16), use by quarter
+-- (DAT81-DAT84) and half year (DAT85, DAT86), and the rates of use, remainder and unposted use
+-- (DAT91-DAT93, in %).
 create view vTbyssyskmye as
 with y as (
     select s.YER, s.TYPID, k.TYPBH, k.TYPNAM, s.SYSBH, s.EXP3 PSYSBH, s.KMBH, s.KMMC, s.EASYCODE, s.JDBH, s.SHJG,
