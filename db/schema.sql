@@ -103,19 +103,15 @@ alter sequence TBYSJSD_SYSBH_seq restart with 2;
 create function jk_loan(bigint, varchar, integer, integer) returns numeric language sql stable as $$
     select coalesce(sum(ISJ), 0) from TBYSJK where EMPID = $1 and QRZT = N'已确认' and cast(YER as integer) between $3 and $4
         and case ZJLB when N'出纳备用金提款' then 'A' when N'定额备用金借款' then 'B' else 'C' end = $2 $$;
--- What an account's valid slips of periods p1 to p2 repaid (kind 1), paid (2) or set off (3).
-create function jk_slip(bigint, integer, integer, integer) returns numeric language sql stable as $$
-    select coalesce(sum(case $2 when 1 then HKJE when 2 then ZFJE else CJJE end), 0) from TBYSJSD
-    where CFGH = $1 and SHJG = 1 and cast(YER as integer) between $3 and $4 $$;
+-- What the valid slips of periods p1 to p2 on a holder's accounts of a kind (null: all but the
+-- cashier's) repaid (kind 1), paid (2) or set off (3).
+create function jk_slip(bigint, varchar, integer, integer, integer) returns numeric language sql stable as $$
+    select coalesce(sum(case $3 when 1 then j.HKJE when 2 then j.ZFJE else j.CJJE end), 0) from TBYSJSD j join TBYSMONEY m on m.ITEMID = j.CFGH
+    where m.EMPID = $1 and (m.HSTYP = $2 or $2 is null and m.HSTYP <> 'A') and j.SHJG = 1 and cast(j.YER as integer) between $4 and $5 $$;
 -- The approved expense claims of an employee in periods p1 to p2.
 create function jk_claim(bigint, integer, integer) returns numeric language sql stable as $$
     select coalesce(sum(p.XX), 0) from tbyssyspz p join employees e on e.EMPNO = p.EMPNO
     where e.SYSID = $1 and p.PZZ = 'Z' and p.SHZT = N'已审核' and cast(p.YER || lpad(p.YUE, 2, '0') as integer) between $2 and $3 $$;
-
--- The accounts with what their holder owes: DAT11234 the loans paid out and not yet returned.
-create view vTbysmoneyye as
-select m.*, jk_loan(m.EMPID, m.HSTYP, 0, m.YER) - jk_slip(m.ITEMID, 1, 0, m.YER) - jk_slip(m.ITEMID, 3, 0, m.YER) DAT11234
-from TBYSMONEY m;
 
 -- 备用金账户 (module 250110), each account in its period: the loans owed at the month's start
 -- (DAT11), lent (DAT12), repaid (DAT13) and set off (DAT14) in the month, and what is owed after
@@ -123,21 +119,25 @@ from TBYSMONEY m;
 -- start (DAT21), claimed (DAT22), paid (DAT23) and set off (DAT24) in the month, and unpaid after
 -- (DAT21234); the same for the year (DAT25-DAT28, DAT25678); the cash paid out and returned in
 -- the month (DAT31, DAT32) and the year (DAT33, DAT34); the limit (DAT35) and what it leaves to
--- lend (DAT36); all that is open (DAT37) and the holder's net debt (DAT38). Claims count on
--- accounts other than the cashier's (A).
+-- lend (DAT36); all that is open (DAT37) and the holder's net debt (DAT38). A holder's loans of a
+-- kind and what settled them count on one account of that kind (LC: the open one, else the
+-- latest), the claims and what settled them on one account other than the cashier's (CL).
 create view vTbysmoneyzh as
 with a as (
-    select m.*, m.YER / 100 * 100 + 1 Y0, case when m.HSTYP = 'A' then 0 else 1 end CL from TBYSMONEY m),
+    select m.*, m.YER / 100 * 100 + 1 Y0,
+        case when m.ITEMID = (select x.ITEMID from TBYSMONEY x where x.EMPID = m.EMPID and x.HSTYP = m.HSTYP order by x.FREOK, x.ITEMID desc limit 1) then 1 else 0 end LC,
+        case when m.ITEMID = (select x.ITEMID from TBYSMONEY x where x.EMPID = m.EMPID and x.HSTYP <> 'A' order by x.FREOK, x.ITEMID desc limit 1) then 1 else 0 end CL
+    from TBYSMONEY m),
 b as (
     select a.*,
-        jk_loan(EMPID, HSTYP, 0, YER - 1) - jk_slip(ITEMID, 1, 0, YER - 1) - jk_slip(ITEMID, 3, 0, YER - 1) DAT11,
-        jk_loan(EMPID, HSTYP, YER, YER) DAT12, jk_slip(ITEMID, 1, YER, YER) DAT13, jk_slip(ITEMID, 3, YER, YER) DAT14,
-        jk_loan(EMPID, HSTYP, 0, Y0 - 1) - jk_slip(ITEMID, 1, 0, Y0 - 1) - jk_slip(ITEMID, 3, 0, Y0 - 1) DAT15,
-        jk_loan(EMPID, HSTYP, Y0, YER) DAT16, jk_slip(ITEMID, 1, Y0, YER) DAT17, jk_slip(ITEMID, 3, Y0, YER) DAT18,
-        CL * (jk_claim(EMPID, 0, YER - 1) - jk_slip(ITEMID, 2, 0, YER - 1) - jk_slip(ITEMID, 3, 0, YER - 1)) DAT21,
-        CL * jk_claim(EMPID, YER, YER) DAT22, jk_slip(ITEMID, 2, YER, YER) DAT23, CL * jk_slip(ITEMID, 3, YER, YER) DAT24,
-        CL * (jk_claim(EMPID, 0, Y0 - 1) - jk_slip(ITEMID, 2, 0, Y0 - 1) - jk_slip(ITEMID, 3, 0, Y0 - 1)) DAT25,
-        CL * jk_claim(EMPID, Y0, YER) DAT26, jk_slip(ITEMID, 2, Y0, YER) DAT27, CL * jk_slip(ITEMID, 3, Y0, YER) DAT28
+        LC * (jk_loan(EMPID, HSTYP, 0, YER - 1) - jk_slip(EMPID, HSTYP, 1, 0, YER - 1) - jk_slip(EMPID, HSTYP, 3, 0, YER - 1)) DAT11,
+        LC * jk_loan(EMPID, HSTYP, YER, YER) DAT12, LC * jk_slip(EMPID, HSTYP, 1, YER, YER) DAT13, LC * jk_slip(EMPID, HSTYP, 3, YER, YER) DAT14,
+        LC * (jk_loan(EMPID, HSTYP, 0, Y0 - 1) - jk_slip(EMPID, HSTYP, 1, 0, Y0 - 1) - jk_slip(EMPID, HSTYP, 3, 0, Y0 - 1)) DAT15,
+        LC * jk_loan(EMPID, HSTYP, Y0, YER) DAT16, LC * jk_slip(EMPID, HSTYP, 1, Y0, YER) DAT17, LC * jk_slip(EMPID, HSTYP, 3, Y0, YER) DAT18,
+        CL * (jk_claim(EMPID, 0, YER - 1) - jk_slip(EMPID, null, 2, 0, YER - 1) - jk_slip(EMPID, null, 3, 0, YER - 1)) DAT21,
+        CL * jk_claim(EMPID, YER, YER) DAT22, CL * jk_slip(EMPID, null, 2, YER, YER) DAT23, CL * jk_slip(EMPID, null, 3, YER, YER) DAT24,
+        CL * (jk_claim(EMPID, 0, Y0 - 1) - jk_slip(EMPID, null, 2, 0, Y0 - 1) - jk_slip(EMPID, null, 3, 0, Y0 - 1)) DAT25,
+        CL * jk_claim(EMPID, Y0, YER) DAT26, CL * jk_slip(EMPID, null, 2, Y0, YER) DAT27, CL * jk_slip(EMPID, null, 3, Y0, YER) DAT28
     from a)
 select case HSTYP when 'A' then N'出纳备用金' when 'B' then N'定额备用金' else N'临时备用金' end HSTYPNAM, BMNAM, EMPNAM, E4,
     DAT11, DAT12, DAT13, DAT14, DAT11 + DAT12 - DAT13 - DAT14 DAT11234,
@@ -152,6 +152,10 @@ select case HSTYP when 'A' then N'出纳备用金' when 'B' then N'定额备用�
     cast(case when YER % 100 = 12 then YER + 89 else YER + 1 end as varchar) NYER, YER / 100 N, YER % 100 Y,
     BMID, EMPID, HSTYP, E1, E2, ITEMID E3, E5, ITEMID E3ITEM, FREOK <> 0 FREOK
 from b;
+
+-- The accounts with what their holder owes: DAT11234 the loans paid out and not yet returned.
+create view vTbysmoneyye as
+select m.*, z.DAT11234 from TBYSMONEY m join vTbysmoneyzh z on z.ITEMID = m.ITEMID;
 
 -- The settlement slips as the account form lists them.
 create view vTbysjsd as
@@ -299,13 +303,13 @@ from vTbyssyskmye m left join (
 
 -- 预算科目明细跟踪表: the opening line of TBYSSYSXMTMP (EXP3 the subject, DAT07N the object, -2
 -- where none was chosen), then the voucher lines of that subject and object in its period, each
--- with the balance left after it.
+-- with the balance left after it (a claim uses the budget, an adjustment PZZ S adds to it).
 create view vTbysledger as
 select k.TYPBH, k.TYPNAM, s.KMBH, t.KMMC, t.isqmth, t.DWRATE, t.PZRQ, t.PZNO, t.ZY, t.SYSBH, t.DAT07N, t.EXP3, t.EXP2, t.JFE, t.DFE, t.YE
 from TBYSSYSXMTMP t left join tbyssyskm s on s.SYSBH = t.EXP3 left join tbyskind k on k.SYSID = s.TYPID
 union all
 select k.TYPBH, k.TYPNAM, m.KMBH, m.KMMC, t.isqmth, t.DWRATE, p.PZRQ, p.PZZ || '-' || p.PZXH, m.ZY, m.SYSBH, t.DAT07N, t.EXP3, t.EXP2, m.JF, m.DF,
-    t.YE - sum(m.JF - m.DF) over (order by p.PZRQ, m.SYSBH)
+    t.YE - sum(case when p.PZZ = 'S' then m.DF - m.JF else m.JF - m.DF end) over (order by p.PZRQ, m.SYSBH)
 from TBYSSYSXMTMP t join tbyssyspzmx m on (t.EXP3 = -2 or m.KMID = t.EXP3) and (t.DAT07N = -2 or t.DAT07N in (m.BMID, m.EMPID))
     join tbyssyspz p on p.SYSBH = m.PZID and pz_in_period(p.YER, p.YUE, t.DWRATE)
     left join tbyssyskm s on s.SYSBH = m.KMID left join tbyskind k on k.SYSID = s.TYPID;

@@ -278,7 +278,7 @@ Public Class BudgetEntryForm
     Private Sub dgvHint_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         Dim intRowCou As Integer
         intRowCou = dgvView.Rows.Count
-        If intRowCou < 2 Then Return
+        If intRowCou < 1 Then Return
         If readValue(Me.Tag, "") = "250030" Then
             If dgvView.Rows(e.RowIndex).Cells("SHJG") IsNot Nothing And dgvView.Rows(e.RowIndex).Cells("DAT11") IsNot Nothing And dgvView.Rows(e.RowIndex).Cells("DAT12") IsNot Nothing Then
                 If CType(dgvView.Rows(e.RowIndex).Cells("SHJG").Value, Boolean) Then

@@ -142,6 +142,7 @@ Partial Public Class ufrmFindOne
         For Each gh As Control In {edtForm.HJ1_GH, edtForm.HJ2_GH, edtForm.HJ3_GH, edtForm.HJ4_GH}
             If gh IsNot Nothing Then AddHandler gh.TextChanged, AddressOf PHandler
         Next
+        BlankIsNull(Me)
         oInitData()
         If edtForm.MainAdpt IsNot Nothing Then
             For Each cmd As OleDbCommand In {edtForm.MainAdpt.SelectCommand, edtForm.MainAdpt.InsertCommand, edtForm.MainAdpt.UpdateCommand, edtForm.MainAdpt.DeleteCommand}
@@ -154,6 +155,20 @@ Partial Public Class ufrmFindOne
             dgvView.DataSource = bsMain
         End If
         MyBase.OnLoad(e)
+    End Sub
+
+    ''' <summary>
+    ''' A blank box bound to a column that is not text gives null: Mono's binding can't parse "" and
+    ''' cancels the box's validation, which keeps the cursor in it and stops 保存's ValidateChildren
+    ''' there, so the boxes after it never reached the row.
+    ''' </summary>
+    Private Sub BlankIsNull(ByVal ctl As Control)
+        For Each bnd As Binding In ctl.DataBindings
+            AddHandler bnd.Parse, Sub(s As Object, e As ConvertEventArgs) If e.DesiredType IsNot GetType(String) AndAlso "".Equals(e.Value) Then e.Value = DBNull.Value
+        Next
+        For Each child As Control In ctl.Controls
+            BlankIsNull(child)
+        Next
     End Sub
 
     ''' <summary>

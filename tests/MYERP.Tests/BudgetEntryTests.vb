@@ -50,6 +50,15 @@ Public Class BudgetEntryTests
         frm.Button6.PerformClick()
         Assert.Equal("0", getFieldValue("tbyssysxm", "count(*)", " where SHJG=1"))
 
+        ' A published item alone in the list is khaki and read-only too.
+        frm.tvData.SelectedNode = frm.tvData.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "[D10]业务部")
+        frm.Button5.PerformClick()
+        Assert.Equal({"30"}, Items(frm))
+        Assert.Equal(Drawing.Color.Khaki, RowColor(frm.dgvView, "SYSBH", "30"))
+        frm.dgvView.CurrentCell = frm.dgvView.Rows(0).Cells("DAT02")
+        Assert.False(frm.dgvView.BeginEdit(True))
+        frm.Button6.PerformClick()
+
         Exec("update tbcwparam set valstr='1' where namstr='ysysegl'")
         frm.Button5.PerformClick()
         Assert.Equal("0", getFieldValue("tbyssysxm", "count(*)", " where SHJG=1"))

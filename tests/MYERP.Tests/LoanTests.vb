@@ -61,6 +61,27 @@ Public Class LoanTests
         Assert.Equal(2, CType(flow.dgvList.DataSource, DataTable).Rows.Count)
     End Sub
 
+    ' Types into a box as the user does: the cursor moves into it first.
+    Private Sub TypeIn(ByVal box As Control, ByVal strText As String)
+        box.Focus()
+        box.Text = strText
+    End Sub
+
+    ' 保存 takes the box with the cursor, and the boxes after a blank number box, also after a delete.
+    <Fact>
+    Public Sub SaveTakesEveryBoxAsTyped()
+        frm.tsbNew.PerformClick()
+        TypeIn(frm.txtBH, "L4") : TypeIn(frm.txtISJ, "44")
+        frm.tsbSave.PerformClick()
+        Assert.Equal("L4|44.00", getFieldValue("TBYSJK", "BH||'|'||ISJ", " where SYSBH=" & frm.lbSysbh.Text))
+        Answer(DialogResult.Yes)
+        frm.tsbDel.PerformClick()
+        frm.tsbNew.PerformClick()
+        TypeIn(frm.txtBH, "L5") : TypeIn(frm.txtGH, "B007") : TypeIn(frm.txtNR, "出差") : TypeIn(frm.txtMemo, "备注")
+        frm.tsbSave.PerformClick()
+        Assert.Equal("L5|B007|出差|备注", getFieldValue("TBYSJK", "string_agg(BH||'|'||GH||'|'||NR||'|'||MEMO, ',')", " where 1=1"))
+    End Sub
+
     <Fact>
     Public Sub SignFollowsTheLimitRulesThePeriodAndTheAccounts()
         Exec("insert into TBYSJK (EMPID,YER,ZJLB,ISJ,QRZT) values (7,'202612',N'定额备用金借款',800,N'已确认')")

@@ -74,6 +74,8 @@ Public Class ReportTests
 
     <Fact>
     Public Sub DetailListsTheOpeningBudgetAndTheVoucherLines()
+        Exec("insert into tbyssyspz (SYSBH,PZRQ,YER,YUE,PZZ,PZXH) values (23,'2026-12-10','2026','12','S',1);" &
+             "insert into tbyssyspzmx (PZID,KMID,BMID,JF,ZY) select 23,11,SYSID,100,N'调增' from departments where DEPNO='D01'")
         Dim frm As MYERP.BudgetDetailForm = OpenModule("250050")
         Answer(DialogResult.OK)
         frm.btnFind.PerformClick()
@@ -89,7 +91,7 @@ Public Class ReportTests
         frm.PeriodBox.SelectedIndex = 0
         frm.btnFind.PerformClick()
         Dim lines As DataRow() = frm.DsMain.Tables("vTbysledger").Select("", "PZRQ")
-        Assert.Equal({"期初预算", "出差北京", "出差上海"}, lines.Select(Function(r) r("ZY").ToString).ToArray)
-        Assert.Equal({400D, 280D, 200D}, lines.Select(Function(r) CDec(r("YE"))).ToArray)
+        Assert.Equal({"期初预算", "出差北京", "出差上海", "调增"}, lines.Select(Function(r) r("ZY").ToString).ToArray)
+        Assert.Equal({400D, 280D, 200D, 300D}, lines.Select(Function(r) CDec(r("YE"))).ToArray)
     End Sub
 End Class
