@@ -51,6 +51,7 @@ Public Class ufrmMain
         Dim frm As Form = CType(Activator.CreateInstance(Type.GetType("MYERP." & item.Name.Trim, True)), Form)
         frm.Tag = item.Tag
         frm.MdiParent = Me
+        frm.WindowState = FormWindowState.Maximized
         frm.Show()
     End Sub
 End Class

@@ -80,7 +80,6 @@ Public Class PettyCashTests
         ' Reopened: the new account owes only the new loan, the closed one nothing.
         Exec("insert into TBYSJK (EMPID,YER,ZJLB,ISJ,QRZT) values (102,'202612',N'定额备用金借款',70,N'已确认')")
         OpenAccount()
-        frm.WindowState = FormWindowState.Maximized
         Assert.Equal({"0.00", "70.00"}, frm.dgvView.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("EMPNAM").Value = "张三").OrderBy(Function(r) r.Cells("ITEMID").Value).Select(Function(r) r.Cells("DAT11234").Value.ToString).ToArray)
         ClickCell(frm.dgvView, frm.dgvView.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("EMPNAM").Value = "张三" AndAlso Not r.Cells("FREOK").Value).Cells("EMPNAM"))
         Dim owed As String = ""
