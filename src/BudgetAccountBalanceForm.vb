@@ -115,7 +115,7 @@ Public Class BudgetAccountBalanceForm
                 End If
 
                 If dgvView.Rows(e.RowIndex).Cells.Item("DAT05").Value.ToString.Trim = "" Then
-                    dgvView.Rows(e.RowIndex).Cells.Item("DAT05").Value = "0"
+                    dgvView.Rows(e.RowIndex).Cells.Item("DAT06").Value = "0"
                 Else
                     dgvView.Rows(e.RowIndex).Cells.Item("DAT06").Value = dgvView.Rows(e.RowIndex).Cells.Item("DAT05").Value
                 End If
@@ -207,6 +207,7 @@ Public Class BudgetAccountBalanceForm
         drTmp.Item("DAT93") = IIf(readValue(edtForm.Mainds.Tables.Item(myhashTab.Item("MASTTAB").ToString.Trim).Compute("sum(DAT93)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables.Item(myhashTab.Item("MASTTAB").ToString.Trim).Compute("sum(DAT93)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & Numjb.Value & ") and (PSYSBH>0))"), ""))
         drTmp.Item("WGZJE") = IIf(readValue(edtForm.Mainds.Tables.Item(myhashTab.Item("MASTTAB").ToString.Trim).Compute("sum(WGZJE)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables.Item(myhashTab.Item("MASTTAB").ToString.Trim).Compute("sum(WGZJE)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & Numjb.Value & ") and (PSYSBH>0))"), ""))
         edtForm.Mainds.Tables.Item(myhashTab.Item("MASTTAB").ToString.Trim).Rows.Add(drTmp)
+        drTmp.AcceptChanges()
     End Sub
 
 
@@ -260,7 +261,7 @@ Public Class BudgetAccountBalanceForm
                     pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab("MGRDTAB")
                     pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
                     pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
-                    pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & myhashTab("MASTKEY").ToString.Trim, " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
+                    pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                     edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
                     edtForm.Mainds.Tables.Item(myhashTab("MASTTAB")).Clear()
                     If myhashTab("ISBILL") <> "T" Then

@@ -245,7 +245,7 @@ Public Class BudgetDetailForm
             pubStrTmp2 += returnStr(edtForm.Buildwhe.ToString().Trim() = "", "", " and (" & edtForm.Buildwhe.ToString().Trim() & ")")
             ' With MASTKEY set, this reads " where (1=1) and KEY in (select CODENAM from
             ' SEARCHTABNAM where (TYPBH=...) and Limitwhe and (Buildwhe))".
-            pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString().Trim() = "", " where (1=1) and " & myhashTab("MASTKEY").ToString().Trim(), " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString().Trim() = "", "sysbh", myhashTab("MASTKEY").ToString().Trim())) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
+            pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString().Trim() = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString().Trim() = "", "sysbh", myhashTab("MASTKEY").ToString().Trim())) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
 
             ' Buildord is appended as it stands, so it must carry its own leading space and ORDER
             ' BY, or be empty.

@@ -285,7 +285,7 @@ Public Class BudgetEntryForm
                     e.CellStyle.BackColor = Color.Khaki
                     dgvView.Rows(e.RowIndex).ReadOnly = True
                 End If
-                If dgvView.Rows(e.RowIndex).Cells("DAT12").Value > dgvView.Rows(e.RowIndex).Cells("DAT02").Value + dgvView.Rows(e.RowIndex).Cells("DAT11").Value Then
+                If Val(dgvView.Rows(e.RowIndex).Cells("DAT12").Value.ToString) > Val(dgvView.Rows(e.RowIndex).Cells("DAT02").Value.ToString) + Val(dgvView.Rows(e.RowIndex).Cells("DAT11").Value.ToString) Then
                     e.CellStyle.BackColor = Color.Pink '超出预算
                 End If
             End If
@@ -333,7 +333,8 @@ Public Class BudgetEntryForm
                 pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab("MGRDTAB")
 
                 pubStrTmp2 &= returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
-                pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & myhashTab("MASTKEY").ToString.Trim, " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
+                pubStrTmp2 &= returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
+                pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                 edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
                 edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNo", pubEmpNo) : edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNO", pubEmpNo)
                 edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNam", pubEmpNam)

@@ -148,7 +148,7 @@ Partial Class BudgetFundSummaryForm
         '
         Me.btnFind.ForeColor = System.Drawing.SystemColors.ControlText
         Me.btnFind.Location = New System.Drawing.Point(896, 3)
-        Me.btnFind.Size = New System.Drawing.Size(98, 46)
+        Me.btnFind.Size = New System.Drawing.Size(51, 46)
         Me.btnFind.Text = "查詢"
         '
         'TextBox1

@@ -168,7 +168,7 @@ Public Class BudgetFundSummaryForm
         dat1.Value = Today() : dat2.Value = Today()
         dat1.CustomFormat = "yyyy"
         dat2.CustomFormat = "yyyy"
-        CompareOpCombo.Items.Add("")
+        If Not CompareOpCombo.Items.Contains("") Then CompareOpCombo.Items.Add("")
         dgvView.isMergeModel = True
 
         BudgetPeriodCombo.Items.Clear()
@@ -247,6 +247,7 @@ Public Class BudgetFundSummaryForm
         rowobj.Item("DAT02") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT02)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT02)", ""), ""))
 
         edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Rows.Add(rowobj)
+        rowobj.AcceptChanges()
 
     End Sub
     Private Sub btnFind_Click(sender As System.Object, e As System.EventArgs) Handles btnFind.Click
@@ -298,7 +299,7 @@ Public Class BudgetFundSummaryForm
                 pubStrTmp2 = pubStrTmp2 & _
                     returnStr(edtForm.Limitwhe = "", "", " and (" & edtForm.Limitwhe & ")") & _
                     returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
-                pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & myhashTab("MASTKEY").ToString.Trim, " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
+                pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                 edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
 
                 edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNo", pubEmpNo)

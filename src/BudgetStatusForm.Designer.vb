@@ -273,7 +273,7 @@ Partial Class BudgetStatusForm
         '
         'DebitTotalBox
         '
-        Me.DebitTotalBox.Location = New System.Drawing.Point(658, 5)
+        Me.DebitTotalBox.Location = New System.Drawing.Point(466, 5)
         Me.DebitTotalBox.Name = "DebitTotalBox"
         Me.DebitTotalBox.Size = New System.Drawing.Size(100, 23)
         Me.DebitTotalBox.TabIndex = 111
@@ -282,7 +282,7 @@ Partial Class BudgetStatusForm
         '
         'CreditTotalBox
         '
-        Me.CreditTotalBox.Location = New System.Drawing.Point(466, 5)
+        Me.CreditTotalBox.Location = New System.Drawing.Point(658, 5)
         Me.CreditTotalBox.Name = "CreditTotalBox"
         Me.CreditTotalBox.Size = New System.Drawing.Size(100, 23)
         Me.CreditTotalBox.TabIndex = 110

@@ -218,7 +218,7 @@ Public Class BudgetStatusForm
         ''期间年度年月
         Me.dat1.CustomFormat = "yyyy"
         Me.dat2.CustomFormat = "yyyy"
-        Me.CompareOperatorBox.Items.Add("")
+        If Not Me.CompareOperatorBox.Items.Contains("") Then Me.CompareOperatorBox.Items.Add("")
         Me.dgvView.isMergeModel = True '合并列
         Me.PeriodBox.Items.Clear()
         Me.PeriodKindBox.Items.Clear()
@@ -279,6 +279,7 @@ Public Class BudgetStatusForm
         drTmp("DAT06") = IIf(sysUtils.readValue(Me.edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT06)", ""), "") = "", "0", sysUtils.readValue(Me.edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT06)", ""), ""))
         drTmp("WGZJE") = IIf(sysUtils.readValue(Me.edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(WGZJE)", ""), "") = "", "0", sysUtils.readValue(Me.edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(WGZJE)", ""), ""))
         Me.edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Rows.Add(drTmp)
+        drTmp.AcceptChanges()
 
     End Sub
 
@@ -303,7 +304,7 @@ Public Class BudgetStatusForm
         If Not (dgvView.Rows(e.RowIndex).Cells("DAT02") Is Nothing) And Not (dgvView.Rows(e.RowIndex).Cells("DAT11") Is Nothing) And Not (dgvView.Rows(e.RowIndex).Cells("DAT12") Is Nothing) Then
             ' Rows where DAT12 exceeds DAT02 + DAT11 turn pink, matching the pink key label. For
             ' example, DAT02 = 1000, DAT11 = 200 and DAT12 = 1300 turns pink.
-            If dgvView.Rows(e.RowIndex).Cells("DAT12").Value > (dgvView.Rows(e.RowIndex).Cells("DAT02").Value + dgvView.Rows(e.RowIndex).Cells("DAT11").Value) Then
+            If Val(dgvView.Rows(e.RowIndex).Cells("DAT12").Value.ToString) > (Val(dgvView.Rows(e.RowIndex).Cells("DAT02").Value.ToString) + Val(dgvView.Rows(e.RowIndex).Cells("DAT11").Value.ToString)) Then
                 e.CellStyle.BackColor = Color.Pink
             End If
         End If
@@ -366,7 +367,7 @@ Public Class BudgetStatusForm
 
                     ' The collected conditions run against SEARCHTABNAM, and the main view returns
                     ' the rows whose MASTKEY is in that result.
-                    sysUtils.pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & myhashTab("MASTKEY").ToString.Trim, " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & sysUtils.pubStrTmp2 & ")"
+                    sysUtils.pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & sysUtils.pubStrTmp2 & ")"
                     Me.edtForm.MainAdpt.SelectCommand.CommandText = sysUtils.pubStrTmp1 & sysUtils.pubStrTmp2 & Me.edtForm.Buildord
 
                     ' Replace is case-sensitive, so both spellings of the employee number
@@ -515,6 +516,7 @@ Public Class BudgetStatusForm
         sysUtils.pubStrTmp2 = strA2
         Dim Frm As New ufrmYsgroup
         Frm.ShowDialog()
+        Frm.Dispose()
     End Sub
 
     Private Sub CompareValueBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CompareValueBox.KeyPress
@@ -557,6 +559,7 @@ Public Class BudgetStatusForm
 
             If Not Me.DsMain.Tables("tbDept") Is Nothing Then DsMain.Tables("tbDept").Clear()
             Me.adtMain.Fill(DsMain, "tbDept")
+            Me.adtMain.SelectCommand = otmpComm
             Dim dr As DataRow
 
 

@@ -230,6 +230,7 @@ Public Class ExpenseStatusForm
         rTmp("DAT32") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT32)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT32)", ""), ""))
         rTmp("DAT33") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT33)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT33)", ""), ""))
         edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Rows.Add(rTmp)
+        rTmp.AcceptChanges()
     End Sub
 
     Private Sub btnFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFind.Click
@@ -253,10 +254,10 @@ Public Class ExpenseStatusForm
         If dgvView.Rows(e.RowIndex).Cells("DAT31") IsNot Nothing And dgvView.Rows(e.RowIndex).Cells("DAT32") IsNot Nothing And dgvView.Rows(e.RowIndex).Cells("DAT33") IsNot Nothing Then
             ' A row turns pink when actual DAT31 exceeds DAT32, or else DAT33, and only when that
             ' budget is positive. Example: 1200 against a DAT32 of 1000 is pink; against a DAT32
-            ' of 0 it is not.
-            If dgvView.Rows(e.RowIndex).Cells("DAT31").Value > dgvView.Rows(e.RowIndex).Cells("DAT32").Value And dgvView.Rows(e.RowIndex).Cells("DAT32").Value > 0 Then
+            ' of 0 it is not. A null amount counts as 0.
+            If Val(dgvView.Rows(e.RowIndex).Cells("DAT31").Value.ToString) > Val(dgvView.Rows(e.RowIndex).Cells("DAT32").Value.ToString) And Val(dgvView.Rows(e.RowIndex).Cells("DAT32").Value.ToString) > 0 Then
                 e.CellStyle.BackColor = Color.Pink
-            ElseIf dgvView.Rows(e.RowIndex).Cells("DAT31").Value > dgvView.Rows(e.RowIndex).Cells("DAT33").Value And dgvView.Rows(e.RowIndex).Cells("DAT33").Value > 0 Then
+            ElseIf Val(dgvView.Rows(e.RowIndex).Cells("DAT31").Value.ToString) > Val(dgvView.Rows(e.RowIndex).Cells("DAT33").Value.ToString) And Val(dgvView.Rows(e.RowIndex).Cells("DAT33").Value.ToString) > 0 Then
                 e.CellStyle.BackColor = Color.Pink
             End If
         End If
@@ -315,7 +316,7 @@ Public Class ExpenseStatusForm
                     ' Rows are chosen by key membership in a subquery over SEARCHTABNAM. The tree
                     ' condition and the filters are therefore evaluated against that table, not
                     ' the displayed view.
-                    pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " + myhashTab("MASTKEY").ToString.Trim, " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
+                    pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " + "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                     edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 + pubStrTmp2 + edtForm.Buildord
                     ' Replace is case-sensitive, hence both "@EmpNo" and "@EmpNO".
                     edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNo", pubEmpNo)
@@ -445,6 +446,7 @@ Public Class ExpenseStatusForm
         ' dialog directly.
         Dim ufrmT As New ufrmYsgroup_Y
         ufrmT.ShowDialog()
+        ufrmT.Dispose()
     End Sub
 
     Private Sub datM1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MonthStartPicker.ValueChanged
@@ -501,6 +503,7 @@ Public Class ExpenseStatusForm
             Me.adtMain.SelectCommand = pubComm2
             If Me.DsMain.Tables("tbDept") IsNot Nothing Then Me.DsMain.Tables("tbDept").Clear()
             Me.adtMain.Fill(Me.DsMain, "tbDept")
+            Me.adtMain.SelectCommand = objComm
 
             ' The loop walks the tbDept snapshot filled just above. It holds only the self rows
             ' from the first batch, one per department.

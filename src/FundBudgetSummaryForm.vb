@@ -230,6 +230,7 @@ Public Class FundBudgetSummaryForm
         dRow("ME2") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(ME2)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(ME2)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & LevelNumeric.Value & ") and (PSYSBH>0))"), ""))
 
         edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Rows.Add(dRow)
+        dRow.AcceptChanges()
 
     End Sub
 

@@ -31,9 +31,9 @@ Partial Public Class LoanAdvanceForm
         ' The limit checks run only when all three values came back; otherwise nothing is blocked
         ' here.
         If sysUtils.pubTempHash1.Count = 3 Then
-            ' A limit of 0 means no limit, and a blank amount counts as 0. With limit 5000, unpaid
-            ' 3000 and amount 2500, the total is 5500, which trips the check.
-            If sysUtils.pubTempHash1("E4") > 0 And sysUtils.pubTempHash1("E4") < Convert.ToDouble(IIf(txtISJ.Text.Trim = "", "0", txtISJ.Text.Trim)) + sysUtils.pubTempHash1("DAT11234") Then
+            ' A limit of 0 means no limit, and a blank or non-numeric amount counts as 0. With limit
+            ' 5000, unpaid 3000 and amount 2500, the total is 5500, which trips the check.
+            If sysUtils.pubTempHash1("E4") > 0 And sysUtils.pubTempHash1("E4") < Convert.ToDouble(IIf(IsNumeric(txtISJ.Text.Trim), txtISJ.Text.Trim, "0")) + sysUtils.pubTempHash1("DAT11234") Then
                 If sysUtils.pubTempHash1("E5") = 1 Then
                     If MessageBox.Show(sysUtils.readValue("借款验证：本次借款额(" & txtISJ.Text.Trim & ")+未归还额(" & sysUtils.pubTempHash1("DAT11234").ToString & ")已经超过了限制额度(" & sysUtils.pubTempHash1("E4").ToString & ")，是否继续借款?", sysUtils.ShowTyp), sysUtils.readValue("超额度提醒", sysUtils.ShowTyp), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.No Then
                         ' (1=2) matches no rows, so appending it blocks the request.

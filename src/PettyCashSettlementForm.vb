@@ -291,7 +291,8 @@ Public Class PettyCashSettlementForm
             pubStrTmp2 = " where " & treebm
             pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab!MGRDTAB
             pubStrTmp2 &= returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
-            pubStrTmp2 = IIf(myhashTab.Item("MASTKEY").ToString.Trim = "", " where (1=1) and " & myhashTab.Item("MASTKEY").ToString.Trim, " where (1=1) and " & IIf(myhashTab.Item("MASTKEY").ToString.Trim = "", "sysbh", myhashTab.Item("MASTKEY").ToString.Trim)) & " in (select " & myhashTab!CODENAM & " from " & myhashTab!SEARCHTABNAM & pubStrTmp2 & ")"
+            pubStrTmp2 &= returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
+            pubStrTmp2 = IIf(myhashTab.Item("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab.Item("MASTKEY").ToString.Trim = "", "sysbh", myhashTab.Item("MASTKEY").ToString.Trim)) & " in (select " & myhashTab!CODENAM & " from " & myhashTab!SEARCHTABNAM & pubStrTmp2 & ")"
             edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
             edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNo", pubEmpNo)
             edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNO", pubEmpNo)

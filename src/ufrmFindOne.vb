@@ -276,6 +276,7 @@ Partial Public Class ufrmFindOne
                     "(sysbh<>0) and (sysbh<>1) and (sysbh=" & NewForm.lbSysbh.Text & ")", "order by dat") = "tbsysevent"
                 .Tag = NewForm.Tag
                 .ShowDialog()
+                .Dispose()
             End With
             Return True
         End Function

@@ -26,6 +26,7 @@ Public Class ufrmYsKmyeb_Y
             NW("DAT32") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT32)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT32)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & Numjb.Value & ") and (PSYSBH>0))"), ""))
             NW("DAT33") = IIf(readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT33)", ""), "") = "", "0", readValue(edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Compute("sum(DAT33)", "(PSYSBH=0 or ((isnull(tmp5,0)+1)=" & Numjb.Value & ") and (PSYSBH>0))"), ""))
             edtForm.Mainds.Tables(myhashTab("MASTTAB").ToString.Trim).Rows.Add(NW)
+            NW.AcceptChanges()
         End If
     End Sub
     Private Sub ufrmYsKmyeb_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -266,7 +267,7 @@ Public Class ufrmYsKmyeb_Y
                 pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
                 pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
                 '双模块
-                pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & myhashTab("MASTKEY").ToString.Trim, " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
+                pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                 edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
                 ' Clearing first drops the old rows and the previous totals row before the refill.
                 edtForm.Mainds.Tables(myhashTab("MASTTAB")).Clear()

@@ -127,7 +127,7 @@ Partial Public Class ufrmYssystz
             Me.edtForm.repNam2 = "repYstzd1"
             Me.edtForm.repfileNam2 = sysUtils.readValue("预算调整单(格式二)", ShowTyp)
             MyBase.oPrtData(10)
-            Me.edtForm.PrintRepName = IIf(Me.edtForm.PrintRepName.Trim = "", "repYsbxd", Me.edtForm.PrintRepName.Trim)
+            Me.edtForm.PrintRepName = IIf(Me.edtForm.PrintRepName.Trim = "", "repYstzd", Me.edtForm.PrintRepName.Trim)
         End If
         pubStrTmp3 = ""
         ' The report reads prtp1 to prtp3 from the shared hash: company name, the amount in words

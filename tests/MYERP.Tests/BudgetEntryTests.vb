@@ -37,6 +37,15 @@ Public Class BudgetEntryTests
         Dim dept As TreeNode = frm.tvData.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "[D10]业务部").Nodes(0)
         frm.tvData.SelectedNode = dept
         Assert.Equal({"31", "32"}, Items(frm))
+        ' Without a master key the tree finds the rows by sysbh.
+        frm.myhashTab("MASTKEY") = ""
+        frm.tvData.SelectedNode = dept.Parent
+        Assert.Equal({"30"}, Items(frm))
+
+        ' An item with no budget amount is not over it.
+        Exec("update tbyssysxm set DAT02=null where SYSBH=32")
+        frm.btnFind.PerformClick()
+        Assert.NotEqual(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "32"))
     End Sub
 
     <Fact>

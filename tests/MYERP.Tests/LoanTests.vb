@@ -104,8 +104,10 @@ Public Class LoanTests
         Assert.Equal("", getFieldValue("TBYSJK", "SHZT", " where SYSBH=" & sysbh))
 
         Exec("update TBYSMONEY set E5=0 where HSTYP='B'; delete from TBYSMONEY where HSTYP='A'")
+        frm.txtISJ.Text = "abc"
         Sign("A", DialogResult.OK)
         Assert.Equal("", getFieldValue("TBYSJK", "SHZT", " where SYSBH=" & sysbh))
+        frm.txtISJ.Text = "500"
 
         Exec("update TBYSMONEY set E5=1; insert into TBYSMONEY (YER,EMPID,EMPNAM,HSTYP) values (202612,9,N'出纳','A')")
         Sign("A", DialogResult.No, DialogResult.OK)

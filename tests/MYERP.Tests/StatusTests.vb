@@ -29,6 +29,12 @@ Public Class StatusTests
         Assert.Equal({800D, 410D}, {total("DAT02"), total("DAT12")}.Cast(Of Decimal).ToArray)
         Assert.Equal(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "32"))
         Assert.NotEqual(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "31"))
+        Assert.True(frm.Label1.Left < frm.DebitTotalBox.Left And frm.DebitTotalBox.Left < frm.Label2.Left)
+        Exec("update tbyssysxm set DAT02=null where SYSBH=31")
+        frm.btnFind.PerformClick()
+        Assert.Equal(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "31"))
+        Exec("update tbyssysxm set DAT02=100 where SYSBH=31")
+        frm.btnFind.PerformClick()
 
         Answer(DialogResult.Cancel)
         frm.btnCount.PerformClick()
@@ -91,6 +97,11 @@ Public Class StatusTests
         frm.btnCount.PerformClick()
         Dim group As DataTable = CType(Seen.OfType(Of MYERP.ufrmYsgroup_Y).Single.dgvGroup.DataSource, DataTable)
         Assert.Equal("166.7%", group.Select("KMMC='张三'").Single()("DATH"))
+
+        ' An item whose budget was cleared has no DAT32 and is not over it.
+        Exec("update tbyssysxm set DAT02=null where SYSBH=31")
+        frm.btnFind.PerformClick()
+        Assert.NotEqual(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "31"))
     End Sub
 
     <Fact>

@@ -116,6 +116,11 @@ Public Class VoucherTests
         Assert.Equal({"400", "900"}, {adj.txt1SYYS.Text, adj.txt1SYYZ.Text})
         adj.btnIns.PerformClick()
         adj.tsbSave.PerformClick()
+        Answer(DialogResult.Cancel)
+        adj.tsbPrint.PerformClick()
+        Dim view As MYERP.ufrmReportView = Application.OpenForms.OfType(Of MYERP.ufrmReportView).Last
+        Assert.StartsWith("repYstzd", view.lbReport.Text)
+        view.Close()
 
         Dim rep As MYERP.BudgetAccountBalanceForm = OpenModule("250040")
         Dim row As DataRow = rep.DsMain.Tables("vTbyssyskmye").Select("KMBH='660101'").Single
