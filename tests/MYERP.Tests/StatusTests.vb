@@ -30,6 +30,7 @@ Public Class StatusTests
         Assert.Equal(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "32"))
         Assert.NotEqual(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "31"))
         Assert.True(frm.Label1.Left < frm.DebitTotalBox.Left And frm.DebitTotalBox.Left < frm.Label2.Left)
+        ' An item with no budget amount and claims against it is over it.
         Exec("update tbyssysxm set DAT02=null where SYSBH=31")
         frm.btnFind.PerformClick()
         Assert.Equal(Drawing.Color.Pink, RowColor(frm.dgvView, "SYSBH", "31"))
