@@ -25,19 +25,19 @@ Partial Class LoanAdvanceForm
         Me.txtDay = New System.Windows.Forms.TextBox With {.Name = "txtDay"}
         Me.txtNR = New System.Windows.Forms.TextBox With {.Name = "txtNR"}
         Me.txtMemo = New System.Windows.Forms.TextBox With {.Name = "txtMemo"}
-        Me.ConfigGroupTextBox = New System.Windows.Forms.TextBox With {.Name = "ConfigGroupTextBox"}
+        Me.txtCFGH = New System.Windows.Forms.TextBox With {.Name = "txtCFGH"}
         Me.TextBox38 = New System.Windows.Forms.TextBox With {.Name = "TextBox38"}
         Me.TextBox37 = New System.Windows.Forms.TextBox With {.Name = "TextBox37"}
         Me.TextBox36 = New System.Windows.Forms.TextBox With {.Name = "TextBox36"}
-        Me.ShelfStatusTextBox = New System.Windows.Forms.TextBox With {.Name = "ShelfStatusTextBox"}
+        Me.txtSHZT = New System.Windows.Forms.TextBox With {.Name = "txtSHZT"}
         Me.txtSHGH = New System.Windows.Forms.TextBox With {.Name = "txtSHGH"}
         Me.txtSHNAM = New System.Windows.Forms.TextBox With {.Name = "txtSHNAM"}
         Me.txtSHDAT = New System.Windows.Forms.TextBox With {.Name = "txtSHDAT"}
-        Me.QrStatusTextBox = New System.Windows.Forms.TextBox With {.Name = "QrStatusTextBox"}
-        Me.QrGroupTextBox = New System.Windows.Forms.TextBox With {.Name = "QrGroupTextBox"}
-        Me.QrNameTextBox = New System.Windows.Forms.TextBox With {.Name = "QrNameTextBox"}
+        Me.txtQRZT = New System.Windows.Forms.TextBox With {.Name = "txtQRZT"}
+        Me.txtQRGH = New System.Windows.Forms.TextBox With {.Name = "txtQRGH"}
+        Me.txtQRNAM = New System.Windows.Forms.TextBox With {.Name = "txtQRNAM"}
         Me.txtQRDAT = New System.Windows.Forms.TextBox With {.Name = "txtQRDAT"}
-        Me.LdStatusTextBox = New System.Windows.Forms.TextBox With {.Name = "LdStatusTextBox"}
+        Me.txtLDZT = New System.Windows.Forms.TextBox With {.Name = "txtLDZT"}
         Me.txtLDGH = New System.Windows.Forms.TextBox With {.Name = "txtLDGH"}
         Me.txtLDNAM = New System.Windows.Forms.TextBox With {.Name = "txtLDNAM"}
         Me.txtLDDAT = New System.Windows.Forms.TextBox With {.Name = "txtLDDAT"}
@@ -73,9 +73,9 @@ Partial Class LoanAdvanceForm
         Me.Label48 = New System.Windows.Forms.Label With {.Name = "Label48", .AutoSize = True}
         Me.Label49 = New System.Windows.Forms.Label With {.Name = "Label49", .AutoSize = True}
         Me.Label50 = New System.Windows.Forms.Label With {.Name = "Label50", .AutoSize = True}
-        Me.ShelfPictureBox = New System.Windows.Forms.PictureBox With {.Name = "ShelfPictureBox", .Size = New System.Drawing.Size(80, 24), .SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom}
-        Me.QrPictureBox = New System.Windows.Forms.PictureBox With {.Name = "QrPictureBox", .Size = New System.Drawing.Size(80, 24), .SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom}
-        Me.LdPictureBox = New System.Windows.Forms.PictureBox With {.Name = "LdPictureBox", .Size = New System.Drawing.Size(80, 24), .SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom}
+        Me.picSH = New System.Windows.Forms.PictureBox With {.Name = "picSH", .Size = New System.Drawing.Size(80, 24), .SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom}
+        Me.picQR = New System.Windows.Forms.PictureBox With {.Name = "picQR", .Size = New System.Drawing.Size(80, 24), .SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom}
+        Me.picLD = New System.Windows.Forms.PictureBox With {.Name = "picLD", .Size = New System.Drawing.Size(80, 24), .SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom}
         Me.EndDateButton = New System.Windows.Forms.Button With {.Name = "EndDateButton", .Visible = False}
         Me.Button3 = New System.Windows.Forms.Button With {.Name = "Button3", .Visible = False}
         Me.Button7 = New System.Windows.Forms.Button With {.Name = "Button7", .Visible = False}
@@ -105,7 +105,7 @@ Partial Class LoanAdvanceForm
         Me.FundTypeCombo.Items.AddRange(New Object() {"出纳备用金提款", "定额备用金借款", "临时备用金借款"})
         Dim fields As Object(,) = {{Me.Label3, "单号", Me.txtBH, "BH", 0, 0}, {Me.Label7, "日期", Me.txtDat, "DAT", 1, 0}, {Me.Label4, "期间", Me.txtYER, "YER", 2, 0}, _
             {Me.Label5, "工号", Me.txtGH, "GH", 0, 1}, {Me.Label8, "姓名", Me.txtNAM, "NAM", 1, 1}, {Me.Label37, "员工ID", Me.txtEMPID, "EMPID", 2, 1}, _
-            {Me.Label10, "部门", Me.txtBM, "BM", 0, 2}, {Me.Label12, "资金类别", Me.FundTypeCombo, "ZJLB", 1, 2}, {Me.Label20, "备用金账户", Me.ConfigGroupTextBox, "CFGH", 2, 2}, _
+            {Me.Label10, "部门", Me.txtBM, "BM", 0, 2}, {Me.Label12, "资金类别", Me.FundTypeCombo, "ZJLB", 1, 2}, {Me.Label20, "备用金账户", Me.txtCFGH, "CFGH", 2, 2}, _
             {Me.Label13, "借款金额", Me.txtISJ, "ISJ", 0, 3}, {Me.Label15, "借款天数", Me.txtDay, "DAY", 1, 3}, {Me.Label18, "借款事由", Me.txtNR, "NR", 2, 3}, _
             {Me.Label2, "备注", Me.txtMemo, "MEMO", 0, 4}, {Me.Label28, "制单人", Me.TextBox38, "ZDRGH", 1, 4}, {Me.Label48, "制单姓名", Me.TextBox37, "ZDRNAM", 2, 4}, _
             {Me.Label49, "制单时间", Me.TextBox36, "ZDRDAT", 0, 5}}
@@ -124,9 +124,9 @@ Partial Class LoanAdvanceForm
         '
         'CheckPanel: a row a sign step: status, number, name, date, signature
         '
-        Dim steps As Object(,) = {{Me.Label14, "审核", Me.ShelfStatusTextBox, Me.txtSHGH, Me.txtSHNAM, Me.txtSHDAT, Me.ShelfPictureBox, "SH"}, _
-            {Me.Label22, "确认", Me.QrStatusTextBox, Me.QrGroupTextBox, Me.QrNameTextBox, Me.txtQRDAT, Me.QrPictureBox, "QR"}, _
-            {Me.Label32, "领导", Me.LdStatusTextBox, Me.txtLDGH, Me.txtLDNAM, Me.txtLDDAT, Me.LdPictureBox, "LD"}}
+        Dim steps As Object(,) = {{Me.Label14, "审核", Me.txtSHZT, Me.txtSHGH, Me.txtSHNAM, Me.txtSHDAT, Me.picSH, "SH"}, _
+            {Me.Label22, "确认", Me.txtQRZT, Me.txtQRGH, Me.txtQRNAM, Me.txtQRDAT, Me.picQR, "QR"}, _
+            {Me.Label32, "领导", Me.txtLDZT, Me.txtLDGH, Me.txtLDNAM, Me.txtLDDAT, Me.picLD, "LD"}}
         Dim heads As Object() = {Me.Label23, "状态", Me.Label24, "工号", Me.Label25, "姓名", Me.Label26, "日期", Me.Label27, "签名"}
         For j As Integer = 0 To 4
             heads(2 * j).Text = heads(2 * j + 1)
@@ -163,20 +163,20 @@ Partial Class LoanAdvanceForm
         Me.edtForm.Mainds = Me.DsMain
         Me.edtForm.StrbhControl = Me.txtBH
         Me.edtForm.EditContain1 = Me.grpStandard
-        Me.edtForm.HJ1_Stat = Me.ShelfStatusTextBox : Me.edtForm.HJ1_GH = Me.txtSHGH : Me.edtForm.HJ1_User = Me.txtSHNAM : Me.edtForm.HJ1_Date = Me.txtSHDAT : Me.picSign1 = Me.ShelfPictureBox
-        Me.edtForm.HJ2_Stat = Me.QrStatusTextBox : Me.edtForm.HJ2_GH = Me.QrGroupTextBox : Me.edtForm.HJ2_User = Me.QrNameTextBox : Me.edtForm.HJ2_Date = Me.txtQRDAT : Me.picSign2 = Me.QrPictureBox
-        Me.edtForm.HJ3_Stat = Me.LdStatusTextBox : Me.edtForm.HJ3_GH = Me.txtLDGH : Me.edtForm.HJ3_User = Me.txtLDNAM : Me.edtForm.HJ3_Date = Me.txtLDDAT : Me.picSign3 = Me.LdPictureBox
+        Me.edtForm.HJ1_Stat = Me.txtSHZT : Me.edtForm.HJ1_GH = Me.txtSHGH : Me.edtForm.HJ1_User = Me.txtSHNAM : Me.edtForm.HJ1_Date = Me.txtSHDAT : Me.picSign1 = Me.picSH
+        Me.edtForm.HJ2_Stat = Me.txtQRZT : Me.edtForm.HJ2_GH = Me.txtQRGH : Me.edtForm.HJ2_User = Me.txtQRNAM : Me.edtForm.HJ2_Date = Me.txtQRDAT : Me.picSign2 = Me.picQR
+        Me.edtForm.HJ3_Stat = Me.txtLDZT : Me.edtForm.HJ3_GH = Me.txtLDGH : Me.edtForm.HJ3_User = Me.txtLDNAM : Me.edtForm.HJ3_Date = Me.txtLDDAT : Me.picSign3 = Me.picLD
         Me.Name = "LoanAdvanceForm"
         Me.ResumeLayout(False)
     End Sub
 
     Friend WithEvents pnlEdit As System.Windows.Forms.Panel
     Friend WithEvents CheckPanel As System.Windows.Forms.Panel
-    Friend WithEvents QrNameTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents QrPictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents ShelfPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents txtQRNAM As System.Windows.Forms.TextBox
+    Friend WithEvents picQR As System.Windows.Forms.PictureBox
+    Friend WithEvents picSH As System.Windows.Forms.PictureBox
     Friend WithEvents Label24 As System.Windows.Forms.Label
-    Friend WithEvents QrGroupTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents txtQRGH As System.Windows.Forms.TextBox
     Friend WithEvents txtQRDAT As System.Windows.Forms.TextBox
     Friend WithEvents Label25 As System.Windows.Forms.Label
     Friend WithEvents Label27 As System.Windows.Forms.Label
@@ -191,12 +191,12 @@ Partial Class LoanAdvanceForm
     Friend WithEvents TextBox36 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox37 As System.Windows.Forms.TextBox
     Friend WithEvents Label37 As System.Windows.Forms.Label
-    Friend WithEvents ShelfStatusTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents QrStatusTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents txtSHZT As System.Windows.Forms.TextBox
+    Friend WithEvents txtQRZT As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents txtMemo As System.Windows.Forms.TextBox
     Friend WithEvents Label28 As System.Windows.Forms.Label
-    Friend WithEvents ConfigGroupTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents txtCFGH As System.Windows.Forms.TextBox
     Friend WithEvents Label20 As System.Windows.Forms.Label
     Friend WithEvents Label18 As System.Windows.Forms.Label
     Friend WithEvents txtDay As System.Windows.Forms.TextBox
@@ -220,13 +220,13 @@ Partial Class LoanAdvanceForm
     Friend WithEvents txtBM As System.Windows.Forms.TextBox
     Friend WithEvents Label32 As System.Windows.Forms.Label
     Friend WithEvents txtLDNAM As System.Windows.Forms.TextBox
-    Friend WithEvents LdPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents picLD As System.Windows.Forms.PictureBox
     Friend WithEvents Label48 As System.Windows.Forms.Label
     Friend WithEvents txtLDGH As System.Windows.Forms.TextBox
     Friend WithEvents txtLDDAT As System.Windows.Forms.TextBox
     Friend WithEvents Label49 As System.Windows.Forms.Label
     Friend WithEvents Label50 As System.Windows.Forms.Label
-    Friend WithEvents LdStatusTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents txtLDZT As System.Windows.Forms.TextBox
     Friend WithEvents txtISJ As System.Windows.Forms.TextBox
     Friend WithEvents EndDateButton As System.Windows.Forms.Button
     Friend WithEvents txtDat As System.Windows.Forms.TextBox

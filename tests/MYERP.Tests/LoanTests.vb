@@ -130,7 +130,7 @@ Public Class LoanTests
         cmd.ExecuteNonQuery()
         NewLoan("100")
         Sign("A", DialogResult.OK)
-        Assert.NotNull(frm.ShelfPictureBox.Image)
+        Assert.NotNull(frm.picSH.Image)
 
         frm.GridMouseUp(frm.dgvView, New MouseEventArgs(MouseButtons.Middle, 1, 0, 0, 0))
         Assert.Equal("项目", CType(frm.dgvView.DataSource, DataTable).Columns(0).ColumnName)
