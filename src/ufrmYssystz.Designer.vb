@@ -139,11 +139,11 @@ Partial Class ufrmYssystz
         Me.txt1BBMC = New System.Windows.Forms.TextBox With {.Name = "txt1BBMC"}
         Me.RateLabel = New System.Windows.Forms.Label With {.Name = "RateLabel"}
         Me.txt1HL = New System.Windows.Forms.TextBox With {.Name = "txt1HL"}
-        Me.CurrencyCombo = New System.Windows.Forms.ComboBox With {.Name = "CurrencyCombo"}
+        Me.BudgetPeriodMemoCombo = New System.Windows.Forms.ComboBox With {.Name = "BudgetPeriodMemoCombo"}
         Me.CurrencyLabel = New System.Windows.Forms.Label With {.Name = "CurrencyLabel"}
-        Me.CustomerNameBox2 = New System.Windows.Forms.TextBox With {.Name = "CustomerNameBox2"}
+        Me.OppositeCustomerNameBox = New System.Windows.Forms.TextBox With {.Name = "OppositeCustomerNameBox"}
         Me.txt1KHID = New System.Windows.Forms.TextBox With {.Name = "txt1KHID"}
-        Me.CustomerCodeBox2 = New System.Windows.Forms.TextBox With {.Name = "CustomerCodeBox2"}
+        Me.OppositeCustomerCodeBox = New System.Windows.Forms.TextBox With {.Name = "OppositeCustomerCodeBox"}
         Me.CustomerCodeLabel = New System.Windows.Forms.Label With {.Name = "CustomerCodeLabel"}
         Me.ReceivablePeriodBox = New System.Windows.Forms.TextBox With {.Name = "ReceivablePeriodBox"}
         Me.lbMEMO = New System.Windows.Forms.Label With {.Name = "lbMEMO"}
@@ -165,8 +165,8 @@ Partial Class ufrmYssystz
         Me.QuantityLabel = New System.Windows.Forms.Label With {.Name = "QuantityLabel"}
         Me.txt1SL = New System.Windows.Forms.TextBox With {.Name = "txt1SL"}
         Me.txt1DW = New System.Windows.Forms.TextBox With {.Name = "txt1DW"}
-        Me.CurrencyNameCombo = New System.Windows.Forms.ComboBox With {.Name = "CurrencyNameCombo"}
-        Me.RateTypeCombo = New System.Windows.Forms.ComboBox With {.Name = "RateTypeCombo"}
+        Me.BudgetPeriodCombo = New System.Windows.Forms.ComboBox With {.Name = "BudgetPeriodCombo"}
+        Me.BudgetPeriodShowCombo = New System.Windows.Forms.ComboBox With {.Name = "BudgetPeriodShowCombo"}
         Me.btnJS = New System.Windows.Forms.Button With {.Name = "btnJS"}
         Me.Label43 = New System.Windows.Forms.Label With {.Name = "Label43"}
         Me.txt1JF = New System.Windows.Forms.TextBox With {.Name = "txt1JF"}
@@ -181,7 +181,7 @@ Partial Class ufrmYssystz
         Me.txt1GSMC = New System.Windows.Forms.TextBox With {.Name = "txt1GSMC"}
         Me.txt1GSID = New System.Windows.Forms.TextBox With {.Name = "txt1GSID"}
         Me.txt1GSBH = New System.Windows.Forms.TextBox With {.Name = "txt1GSBH"}
-        Me.CompanyCodeLabel = New System.Windows.Forms.Label With {.Name = "CompanyCodeLabel"}
+        Me.SupplierLabel = New System.Windows.Forms.Label With {.Name = "SupplierLabel"}
         Me.txt1YSJE = New System.Windows.Forms.TextBox With {.Name = "txt1YSJE"}
         Me.adtMX1 = New System.Data.OleDb.OleDbDataAdapter
         Me.OleDbCommand1 = New System.Data.OleDb.OleDbCommand
@@ -320,9 +320,9 @@ Partial Class ufrmYssystz
         Me.Label35.Text = "姓名" : Me.Label35.Location = New System.Drawing.Point(655, 33) : Me.Label35.AutoSize = True
         Me.txt1EMPNAM.Location = New System.Drawing.Point(725, 30) : Me.txt1EMPNAM.Size = New System.Drawing.Size(130, 21)
         Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label35, Me.txt1EMPNAM})
-        Me.CompanyCodeLabel.Text = "供商" : Me.CompanyCodeLabel.Location = New System.Drawing.Point(10, 57) : Me.CompanyCodeLabel.AutoSize = True
+        Me.SupplierLabel.Text = "供商" : Me.SupplierLabel.Location = New System.Drawing.Point(10, 57) : Me.SupplierLabel.AutoSize = True
         Me.txt1GSBH.Location = New System.Drawing.Point(80, 54) : Me.txt1GSBH.Size = New System.Drawing.Size(130, 21)
-        Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.CompanyCodeLabel, Me.txt1GSBH})
+        Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.SupplierLabel, Me.txt1GSBH})
         Me.Label31.Text = "供商名称" : Me.Label31.Location = New System.Drawing.Point(225, 57) : Me.Label31.AutoSize = True
         Me.txt1GSMC.Location = New System.Drawing.Point(295, 54) : Me.txt1GSMC.Size = New System.Drawing.Size(130, 21)
         Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label31, Me.txt1GSMC})
@@ -375,11 +375,11 @@ Partial Class ufrmYssystz
         Me.txt1KMMC1.Location = New System.Drawing.Point(295, 150) : Me.txt1KMMC1.Size = New System.Drawing.Size(130, 21)
         Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label17, Me.txt1KMMC1})
         Me.CustomerCodeLabel.Text = "客户" : Me.CustomerCodeLabel.Location = New System.Drawing.Point(440, 153) : Me.CustomerCodeLabel.AutoSize = True
-        Me.CustomerCodeBox2.Location = New System.Drawing.Point(510, 150) : Me.CustomerCodeBox2.Size = New System.Drawing.Size(130, 21)
-        Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.CustomerCodeLabel, Me.CustomerCodeBox2})
+        Me.OppositeCustomerCodeBox.Location = New System.Drawing.Point(510, 150) : Me.OppositeCustomerCodeBox.Size = New System.Drawing.Size(130, 21)
+        Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.CustomerCodeLabel, Me.OppositeCustomerCodeBox})
         Me.Label18.Text = "客户名称" : Me.Label18.Location = New System.Drawing.Point(655, 153) : Me.Label18.AutoSize = True
-        Me.CustomerNameBox2.Location = New System.Drawing.Point(725, 150) : Me.CustomerNameBox2.Size = New System.Drawing.Size(130, 21)
-        Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label18, Me.CustomerNameBox2})
+        Me.OppositeCustomerNameBox.Location = New System.Drawing.Point(725, 150) : Me.OppositeCustomerNameBox.Size = New System.Drawing.Size(130, 21)
+        Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label18, Me.OppositeCustomerNameBox})
         Me.AmountLabel.Text = "预算额" : Me.AmountLabel.Location = New System.Drawing.Point(10, 177) : Me.AmountLabel.AutoSize = True
         Me.txt1YSJE.Location = New System.Drawing.Point(80, 174) : Me.txt1YSJE.Size = New System.Drawing.Size(130, 21)
         Me.InsertPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.AmountLabel, Me.txt1YSJE})
@@ -483,9 +483,9 @@ Partial Class ufrmYssystz
         Me.pnlCount.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label22, Me.TextBox38, Me.TextBox37, Me.TextBox36})
         Me.pnlCount.Dock = System.Windows.Forms.DockStyle.Bottom : Me.pnlCount.Height = 136
         '
-        'Fields that no job of this form fills, kept out of sight
+        'Fields that this form never fills, kept out of sight
         '
-        For Each ctl As System.Windows.Forms.Control In {Me.BudgetPeriodBox, Me.txtFHE, Me.txt1KHID1, Me.txt1KMID1, Me.SelectSubjectButton, Me.SelectPayeeButton, Me.SelectBudgetSubjectButton, Me.SelectCaseButton, Me.SelectCaseTwoButton, Me.Label23, Me.picSHT, Me.picFHT, Me.txtCKXX, Me.txtYUES, Me.txtYERS, Me.txt1KMID, Me.CurrencyCombo, Me.txt1KHID, Me.ReceivablePeriodBox, Me.txt1EMPID, Me.txt1BMID, Me.CurrencyNameCombo, Me.RateTypeCombo, Me.txt1WLID, Me.txt1CKID, Me.txt1GSID}
+        For Each ctl As System.Windows.Forms.Control In {Me.BudgetPeriodBox, Me.txtFHE, Me.txt1KHID1, Me.txt1KMID1, Me.SelectSubjectButton, Me.SelectPayeeButton, Me.SelectBudgetSubjectButton, Me.SelectCaseButton, Me.SelectCaseTwoButton, Me.Label23, Me.picSHT, Me.picFHT, Me.txtCKXX, Me.txtYUES, Me.txtYERS, Me.txt1KMID, Me.BudgetPeriodMemoCombo, Me.txt1KHID, Me.ReceivablePeriodBox, Me.txt1EMPID, Me.txt1BMID, Me.BudgetPeriodCombo, Me.BudgetPeriodShowCombo, Me.txt1WLID, Me.txt1CKID, Me.txt1GSID}
             ctl.Visible = False
             Me.InsertPanel.Controls.Add(ctl)
         Next

@@ -21,11 +21,11 @@ Partial Class ufrmYssystz
     Friend WithEvents txt1BBMC As System.Windows.Forms.TextBox
     Friend WithEvents RateLabel As System.Windows.Forms.Label
     Friend WithEvents txt1HL As System.Windows.Forms.TextBox
-    Friend WithEvents CurrencyCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents BudgetPeriodMemoCombo As System.Windows.Forms.ComboBox
     Friend WithEvents CurrencyLabel As System.Windows.Forms.Label
-    Friend WithEvents CustomerNameBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents OppositeCustomerNameBox As System.Windows.Forms.TextBox
     Friend WithEvents txt1KHID As System.Windows.Forms.TextBox
-    Friend WithEvents CustomerCodeBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents OppositeCustomerCodeBox As System.Windows.Forms.TextBox
     Friend WithEvents CustomerCodeLabel As System.Windows.Forms.Label
     Friend WithEvents ReceivablePeriodBox As System.Windows.Forms.TextBox
     Friend WithEvents lbMEMO As System.Windows.Forms.Label
@@ -47,8 +47,8 @@ Partial Class ufrmYssystz
     Friend WithEvents QuantityLabel As System.Windows.Forms.Label
     Friend WithEvents txt1SL As System.Windows.Forms.TextBox
     Friend WithEvents txt1DW As System.Windows.Forms.TextBox
-    Friend WithEvents CurrencyNameCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents RateTypeCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents BudgetPeriodCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents BudgetPeriodShowCombo As System.Windows.Forms.ComboBox
     Friend WithEvents btnJS As System.Windows.Forms.Button
     Friend WithEvents Label43 As System.Windows.Forms.Label
     Friend WithEvents txt1JF As System.Windows.Forms.TextBox
@@ -63,6 +63,6 @@ Partial Class ufrmYssystz
     Friend WithEvents txt1GSMC As System.Windows.Forms.TextBox
     Friend WithEvents txt1GSID As System.Windows.Forms.TextBox
     Friend WithEvents txt1GSBH As System.Windows.Forms.TextBox
-    Friend WithEvents CompanyCodeLabel As System.Windows.Forms.Label
+    Friend WithEvents SupplierLabel As System.Windows.Forms.Label
     Friend WithEvents txt1YSJE As System.Windows.Forms.TextBox
 End Class

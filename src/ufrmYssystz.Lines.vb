@@ -84,7 +84,7 @@ Partial Public Class ufrmYssystz
     ''' Enter makes no beep in the code boxes; in the second subject's it opens the lookup.
     ''' </summary>
     Private Sub txt1KMBH_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txt1KMBH.KeyPress, txt1KMBH1.KeyPress, txtEMPNO.KeyPress
-        If e.KeyChar <> Chr(13) Then Exit Sub
+        If e.KeyChar <> vbCr Then Exit Sub
         e.Handled = True
         If sender Is txt1KMBH1 Then txt1KMBH1_DoubleClick(sender, e)
     End Sub
@@ -219,7 +219,7 @@ Partial Public Class ufrmYssystz
     ''' Clears the other subject (of an adjustment) and its customer.
     ''' </summary>
     Private Sub btnClsone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClsone.Click
-        txt1KMBH1.Text = "" : CustomerCodeBox2.Text = "" : CustomerNameBox2.Text = "" : txt1KHID1.Text = "0"
+        txt1KMBH1.Text = "" : OppositeCustomerCodeBox.Text = "" : OppositeCustomerNameBox.Text = "" : txt1KHID1.Text = "0"
     End Sub
 
     Private Sub dgvMain_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvMain.CellFormatting

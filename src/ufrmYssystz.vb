@@ -96,7 +96,7 @@ Partial Public Class ufrmYssystz
     ''' <summary>
     ''' The date picker opens from either the button or a double-click on the text box.
     ''' </summary>
-    Private Sub btnYJRQ_Click(sender As Object, e As System.EventArgs) Handles btnPZRQ.Click, txtPZRQ.DoubleClick
+    Private Sub btnPZRQ_Click(sender As Object, e As System.EventArgs) Handles btnPZRQ.Click, txtPZRQ.DoubleClick
         Me.showDat(Me.txtPZRQ)
     End Sub
 
@@ -147,17 +147,17 @@ Partial Public Class ufrmYssystz
         getFieldValues("tbsystyp", "val", "where kind=N'财务结算'", True, pubTempHash2, SettlementMethodCombo)
         getFieldValues("tbsystyp", "val", "where kind=N" & AddYh(IIf(myhashTab("BH") = "250021", "报销摘要", "调整摘要"), 3), True, pubTempHash2, SummaryCombo)
 
-        Me.CurrencyCombo.Items.Clear()
-        Me.RateTypeCombo.Items.Clear()
-        Me.CurrencyNameCombo.Items.Clear()
+        Me.BudgetPeriodMemoCombo.Items.Clear()
+        Me.BudgetPeriodShowCombo.Items.Clear()
+        Me.BudgetPeriodCombo.Items.Clear()
         ' When SHOW is null or blank, the third column defaults to '1'.
         ExecSQL("select VAL,MEMO,(case when isnull(SHOW,'')<>'' then isnull(SHOW,'') else '1' end) EXP from tbsystyp where kind=N'预算账期'", True, pubRead1, True, pubComm1)
         ' The three combos are filled row by row, so the same index in each one refers to the same
         ' tbsystyp row. Sorting or removing items in one combo breaks that pairing.
         Do While pubRead1.Read
-            Me.CurrencyNameCombo.Items.Add(readValue(pubRead1.GetValue(0), ShowTyp))
-            Me.CurrencyCombo.Items.Add(readValue(pubRead1.GetValue(1), ShowTyp))
-            Me.RateTypeCombo.Items.Add(readValue(pubRead1.GetValue(2), ShowTyp))
+            Me.BudgetPeriodCombo.Items.Add(readValue(pubRead1.GetValue(0), ShowTyp))
+            Me.BudgetPeriodMemoCombo.Items.Add(readValue(pubRead1.GetValue(1), ShowTyp))
+            Me.BudgetPeriodShowCombo.Items.Add(readValue(pubRead1.GetValue(2), ShowTyp))
         Loop
         Me.CurrencyLabel.Tag = "N"
     End Sub

@@ -96,9 +96,9 @@ Public Class VoucherTests
         PressKey(frm.txtEMPNO, Keys.Enter)
         Assert.Equal("张三", frm.txtEMPNAM.Text)
 
-        frm.CustomerCodeBox.Text = "C1" : frm.txt1KMBH1.Text = "6602" : frm.CustomerCodeBox2.Text = "C2" : frm.CustomerNameBox2.Text = "客户二"
+        frm.CustomerCodeBox.Text = "C1" : frm.txt1KMBH1.Text = "6602" : frm.OppositeCustomerCodeBox.Text = "C2" : frm.OppositeCustomerNameBox.Text = "客户二"
         frm.btnClsone.PerformClick()
-        Assert.Equal({"C1", "", "", ""}, {frm.CustomerCodeBox.Text, frm.txt1KMBH1.Text, frm.CustomerCodeBox2.Text, frm.CustomerNameBox2.Text})
+        Assert.Equal({"C1", "", "", ""}, {frm.CustomerCodeBox.Text, frm.txt1KMBH1.Text, frm.OppositeCustomerCodeBox.Text, frm.OppositeCustomerNameBox.Text})
     End Sub
 
     <Fact>
