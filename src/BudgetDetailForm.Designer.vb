@@ -32,14 +32,14 @@ Partial Class BudgetDetailForm
         Me.tvData = New System.Windows.Forms.TreeView()
         Me.LevelNumeric = New System.Windows.Forms.NumericUpDown()
         Me.LevelLabel = New System.Windows.Forms.Label()
-        Me.SubjectCodeBox = New System.Windows.Forms.TextBox()
-        Me.Label5 = New System.Windows.Forms.Label()
-        Me.SubjectNameBox = New System.Windows.Forms.TextBox()
-        Me.txtKMID = New System.Windows.Forms.TextBox()
-        Me.ObjectNameBox = New System.Windows.Forms.TextBox()
         Me.ObjectCodeBox = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.ObjectNameBox = New System.Windows.Forms.TextBox()
+        Me.ObjectIdBox = New System.Windows.Forms.TextBox()
+        Me.SubjectNameBox = New System.Windows.Forms.TextBox()
+        Me.SubjectCodeBox = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.txtKHID = New System.Windows.Forms.TextBox()
+        Me.SubjectIdBox = New System.Windows.Forms.TextBox()
         Me.PeriodBox = New System.Windows.Forms.ComboBox()
         Me.PeriodCodeBox = New System.Windows.Forms.ComboBox()
         Me.SelectSubjectButton = New System.Windows.Forms.Button()
@@ -80,24 +80,24 @@ Partial Class BudgetDetailForm
         'pnlBottom
         '
         Me.pnlBottom.Controls.Add(Me.RestrictionLabel)
-        Me.pnlBottom.Controls.Add(Me.ObjectNameBox)
         Me.pnlBottom.Controls.Add(Me.SubjectNameBox)
+        Me.pnlBottom.Controls.Add(Me.ObjectNameBox)
         Me.pnlBottom.Controls.Add(Me.SelectObjectButton)
         Me.pnlBottom.Controls.Add(Me.SelectSubjectButton)
         Me.pnlBottom.Controls.Add(Me.PeriodCodeBox)
         Me.pnlBottom.Controls.Add(Me.PeriodBox)
-        Me.pnlBottom.Controls.Add(Me.ObjectCodeBox)
-        Me.pnlBottom.Controls.Add(Me.Label1)
-        Me.pnlBottom.Controls.Add(Me.txtKHID)
         Me.pnlBottom.Controls.Add(Me.SubjectCodeBox)
+        Me.pnlBottom.Controls.Add(Me.Label1)
+        Me.pnlBottom.Controls.Add(Me.SubjectIdBox)
+        Me.pnlBottom.Controls.Add(Me.ObjectCodeBox)
         Me.pnlBottom.Controls.Add(Me.Label5)
         Me.pnlBottom.Controls.Add(Me.LevelLabel)
         Me.pnlBottom.Controls.Add(Me.LevelNumeric)
         Me.pnlBottom.Controls.Add(Me.chkHide)
-        Me.pnlBottom.Controls.Add(Me.txtKMID)
+        Me.pnlBottom.Controls.Add(Me.ObjectIdBox)
         Me.pnlBottom.Size = New System.Drawing.Size(956, 54)
         Me.pnlBottom.Controls.SetChildIndex(Me.chkFormat, 0)
-        Me.pnlBottom.Controls.SetChildIndex(Me.txtKMID, 0)
+        Me.pnlBottom.Controls.SetChildIndex(Me.ObjectIdBox, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.chkDat, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.dat1, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.lbTo, 0)
@@ -110,16 +110,16 @@ Partial Class BudgetDetailForm
         Me.pnlBottom.Controls.SetChildIndex(Me.LevelNumeric, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.LevelLabel, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.Label5, 0)
-        Me.pnlBottom.Controls.SetChildIndex(Me.SubjectCodeBox, 0)
-        Me.pnlBottom.Controls.SetChildIndex(Me.txtKHID, 0)
-        Me.pnlBottom.Controls.SetChildIndex(Me.Label1, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.ObjectCodeBox, 0)
+        Me.pnlBottom.Controls.SetChildIndex(Me.SubjectIdBox, 0)
+        Me.pnlBottom.Controls.SetChildIndex(Me.Label1, 0)
+        Me.pnlBottom.Controls.SetChildIndex(Me.SubjectCodeBox, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.PeriodBox, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.PeriodCodeBox, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.SelectSubjectButton, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.SelectObjectButton, 0)
-        Me.pnlBottom.Controls.SetChildIndex(Me.SubjectNameBox, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.ObjectNameBox, 0)
+        Me.pnlBottom.Controls.SetChildIndex(Me.SubjectNameBox, 0)
         Me.pnlBottom.Controls.SetChildIndex(Me.RestrictionLabel, 0)
         '
         'btnAdvance
@@ -274,13 +274,13 @@ Partial Class BudgetDetailForm
         Me.LevelLabel.TabIndex = 109
         Me.LevelLabel.Text = "科目级别:"
         '
-        'SubjectCodeBox
+        'ObjectCodeBox
         '
-        Me.SubjectCodeBox.Location = New System.Drawing.Point(89, 28)
-        Me.SubjectCodeBox.Name = "SubjectCodeBox"
-        Me.SubjectCodeBox.Size = New System.Drawing.Size(78, 23)
-        Me.SubjectCodeBox.TabIndex = 115
-        Me.SubjectCodeBox.Visible = False
+        Me.ObjectCodeBox.Location = New System.Drawing.Point(89, 28)
+        Me.ObjectCodeBox.Name = "ObjectCodeBox"
+        Me.ObjectCodeBox.Size = New System.Drawing.Size(78, 23)
+        Me.ObjectCodeBox.TabIndex = 115
+        Me.ObjectCodeBox.Visible = False
         '
         'Label5
         '
@@ -291,40 +291,40 @@ Partial Class BudgetDetailForm
         Me.Label5.TabIndex = 114
         Me.Label5.Text = "报销对象*"
         '
-        'SubjectNameBox
-        '
-        Me.SubjectNameBox.Location = New System.Drawing.Point(89, 28)
-        Me.SubjectNameBox.Name = "SubjectNameBox"
-        Me.SubjectNameBox.ReadOnly = True
-        Me.SubjectNameBox.Size = New System.Drawing.Size(174, 23)
-        Me.SubjectNameBox.TabIndex = 116
-        '
-        'txtKMID
-        '
-        Me.txtKMID.Location = New System.Drawing.Point(294, 27)
-        Me.txtKMID.Name = "txtKMID"
-        Me.txtKMID.ReadOnly = True
-        Me.txtKMID.Size = New System.Drawing.Size(16, 23)
-        Me.txtKMID.TabIndex = 117
-        Me.txtKMID.Text = "0"
-        Me.txtKMID.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.txtKMID.Visible = False
-        '
         'ObjectNameBox
         '
-        Me.ObjectNameBox.Location = New System.Drawing.Point(89, 3)
+        Me.ObjectNameBox.Location = New System.Drawing.Point(89, 28)
         Me.ObjectNameBox.Name = "ObjectNameBox"
         Me.ObjectNameBox.ReadOnly = True
         Me.ObjectNameBox.Size = New System.Drawing.Size(174, 23)
-        Me.ObjectNameBox.TabIndex = 120
+        Me.ObjectNameBox.TabIndex = 116
         '
-        'ObjectCodeBox
+        'ObjectIdBox
         '
-        Me.ObjectCodeBox.Location = New System.Drawing.Point(89, 3)
-        Me.ObjectCodeBox.Name = "ObjectCodeBox"
-        Me.ObjectCodeBox.Size = New System.Drawing.Size(78, 23)
-        Me.ObjectCodeBox.TabIndex = 119
-        Me.ObjectCodeBox.Visible = False
+        Me.ObjectIdBox.Location = New System.Drawing.Point(294, 27)
+        Me.ObjectIdBox.Name = "ObjectIdBox"
+        Me.ObjectIdBox.ReadOnly = True
+        Me.ObjectIdBox.Size = New System.Drawing.Size(16, 23)
+        Me.ObjectIdBox.TabIndex = 117
+        Me.ObjectIdBox.Text = "0"
+        Me.ObjectIdBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.ObjectIdBox.Visible = False
+        '
+        'SubjectNameBox
+        '
+        Me.SubjectNameBox.Location = New System.Drawing.Point(89, 3)
+        Me.SubjectNameBox.Name = "SubjectNameBox"
+        Me.SubjectNameBox.ReadOnly = True
+        Me.SubjectNameBox.Size = New System.Drawing.Size(174, 23)
+        Me.SubjectNameBox.TabIndex = 120
+        '
+        'SubjectCodeBox
+        '
+        Me.SubjectCodeBox.Location = New System.Drawing.Point(89, 3)
+        Me.SubjectCodeBox.Name = "SubjectCodeBox"
+        Me.SubjectCodeBox.Size = New System.Drawing.Size(78, 23)
+        Me.SubjectCodeBox.TabIndex = 119
+        Me.SubjectCodeBox.Visible = False
         '
         'Label1
         '
@@ -335,16 +335,16 @@ Partial Class BudgetDetailForm
         Me.Label1.TabIndex = 118
         Me.Label1.Text = "预算科目*"
         '
-        'txtKHID
+        'SubjectIdBox
         '
-        Me.txtKHID.Location = New System.Drawing.Point(294, 3)
-        Me.txtKHID.Name = "txtKHID"
-        Me.txtKHID.ReadOnly = True
-        Me.txtKHID.Size = New System.Drawing.Size(16, 23)
-        Me.txtKHID.TabIndex = 121
-        Me.txtKHID.Text = "0"
-        Me.txtKHID.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.txtKHID.Visible = False
+        Me.SubjectIdBox.Location = New System.Drawing.Point(294, 3)
+        Me.SubjectIdBox.Name = "SubjectIdBox"
+        Me.SubjectIdBox.ReadOnly = True
+        Me.SubjectIdBox.Size = New System.Drawing.Size(16, 23)
+        Me.SubjectIdBox.TabIndex = 121
+        Me.SubjectIdBox.Text = "0"
+        Me.SubjectIdBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.SubjectIdBox.Visible = False
         '
         'PeriodBox
         '
@@ -433,14 +433,14 @@ Partial Class BudgetDetailForm
     Friend WithEvents tvData As System.Windows.Forms.TreeView
     Friend WithEvents LevelLabel As System.Windows.Forms.Label
     Friend WithEvents LevelNumeric As System.Windows.Forms.NumericUpDown
-    Friend WithEvents SubjectNameBox As System.Windows.Forms.TextBox
-    Friend WithEvents SubjectCodeBox As System.Windows.Forms.TextBox
-    Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents txtKMID As System.Windows.Forms.TextBox
     Friend WithEvents ObjectNameBox As System.Windows.Forms.TextBox
     Friend WithEvents ObjectCodeBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents ObjectIdBox As System.Windows.Forms.TextBox
+    Friend WithEvents SubjectNameBox As System.Windows.Forms.TextBox
+    Friend WithEvents SubjectCodeBox As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents txtKHID As System.Windows.Forms.TextBox
+    Friend WithEvents SubjectIdBox As System.Windows.Forms.TextBox
     Friend WithEvents PeriodCodeBox As System.Windows.Forms.ComboBox
     Friend WithEvents PeriodBox As System.Windows.Forms.ComboBox
     Friend WithEvents SelectObjectButton As System.Windows.Forms.Button

@@ -46,7 +46,7 @@ Public Class BudgetDetailForm
             ' The id is appended after a literal 0. An id of 15 gives "a.dat07n=015", compared
             ' numerically as 15, and a blank id still gives "a.dat07n=0". DWRATE is matched
             ' against the code in PeriodCodeBox, not the display text in PeriodBox.
-            strTmp &= "0 JFE,0 DFE,DAT02 YE from tbyssysxmjz) a where " & IIf(SubjectNameBox.Text = "", "(1=1)", "a.dat07n=0" & txtKMID.Text) & IIf(ObjectNameBox.Text = "", "", " and a.exp3=0" & txtKHID.Text) & " and DWRATE=" & AddYh(PeriodCodeBox.Text.Trim(), 3)
+            strTmp &= "0 JFE,0 DFE,DAT02 YE from tbyssysxmjz) a where " & IIf(ObjectNameBox.Text = "", "(1=1)", "a.dat07n=0" & ObjectIdBox.Text) & IIf(SubjectNameBox.Text = "", "", " and a.exp3=0" & SubjectIdBox.Text) & " and DWRATE=" & AddYh(PeriodCodeBox.Text.Trim(), 3)
             ExecSQL(strTmp, False, Nothing, True, Nothing)
 
 
@@ -63,7 +63,7 @@ Public Class BudgetDetailForm
             strTmp &= "select isnull(isqmth,0) isqmth,cast(DWRATE as varchar) DWRATE,' ' PZRQ,' '  PZNO,N'期初预算' ZY,0 SYSBH,DAT07N,EXP3,EXP2,KMMC,"
             strTmp &= "0 JFE,0 DFE,DAT02 YE from tbyssysxm union "
             strTmp &= "select isnull(isqmth,0) isqmth,cast(DWRATE as varchar) DWRATE,' ' PZRQ,''  PZNO,N'期初预算' ZY,0 SYSBH,DAT07N,EXP3,EXP2,KMMC,"
-            strTmp &= "0 JFE,0 DFE,DAT02 YE from tbyssysxmjz) a where " & IIf(SubjectNameBox.Text = "", "(1=1)", "a.dat07n=0" & txtKMID.Text) & IIf(ObjectNameBox.Text = "", "", " and a.exp3=0" & txtKHID.Text) & " and DWRATE=" & AddYh(PeriodCodeBox.Text.Trim(), 3)
+            strTmp &= "0 JFE,0 DFE,DAT02 YE from tbyssysxmjz) a where " & IIf(ObjectNameBox.Text = "", "(1=1)", "a.dat07n=0" & ObjectIdBox.Text) & IIf(SubjectNameBox.Text = "", "", " and a.exp3=0" & SubjectIdBox.Text) & " and DWRATE=" & AddYh(PeriodCodeBox.Text.Trim(), 3)
             strTmp &= IIf(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
             strTmp &= "),0)"
             ExecSQL(strTmp, False, Nothing, True, Nothing)
@@ -71,8 +71,8 @@ Public Class BudgetDetailForm
 
             ' When a side was not chosen, its column on the temp row is overwritten with -2. A
             ' chosen side keeps its id.
-            strTmp = "update TBYSSYSXMTMP set " & IIf(SubjectNameBox.Text <> "", "dat07n=dat07n", "dat07n=-2")
-            strTmp &= ";update TBYSSYSXMTMP set " & IIf(ObjectNameBox.Text <> "", "exp3=exp3", "exp3=-2")
+            strTmp = "update TBYSSYSXMTMP set " & IIf(ObjectNameBox.Text <> "", "dat07n=dat07n", "dat07n=-2")
+            strTmp &= ";update TBYSSYSXMTMP set " & IIf(SubjectNameBox.Text <> "", "exp3=exp3", "exp3=-2")
             ExecSQL(strTmp, False, Nothing, True, Nothing)
         Catch ex As Exception
             ExecSQL("delete from TBYSSYSXMTMP", False, Nothing, True, Nothing)
@@ -195,7 +195,7 @@ Public Class BudgetDetailForm
 
     Private Sub btnFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFind.Click
         ' The reminder does not stop the search; addCount still runs.
-        If SubjectNameBox.Text = "" And ObjectNameBox.Text = "" Then MsgBox(readValue("提醒:通过在*栏位中双击选择要查询的预算科目或预算对象(两者至少需要选择一项)！", ShowTyp))
+        If ObjectNameBox.Text = "" And SubjectNameBox.Text = "" Then MsgBox(readValue("提醒:通过在*栏位中双击选择要查询的预算科目或预算对象(两者至少需要选择一项)！", ShowTyp))
         addCount()
     End Sub
 
@@ -260,14 +260,14 @@ Public Class BudgetDetailForm
         End If
     End Sub
 
-    Private Sub txtKMBH_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubjectCodeBox.TextChanged
-        SubjectNameBox.Text = "" : txtKMID.Text = "0" : PeriodBox.Items.Clear() : PeriodCodeBox.Items.Clear()
+    Private Sub ObjectCodeBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ObjectCodeBox.TextChanged
+        ObjectNameBox.Text = "" : ObjectIdBox.Text = "0" : PeriodBox.Items.Clear() : PeriodCodeBox.Items.Clear()
         edtForm.Mainds.Tables(myhashTab("MASTTAB")).Clear()
-        ' SubjectNameBox was just blanked, so the period query runs only when ObjectNameBox is
-        ' set, and its subject filter is always (1=1).
-        If ObjectNameBox.Text = "" And SubjectNameBox.Text = "" Then Exit Sub
-        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim())
-        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim()) & " order by dwrate desc"
+        ' ObjectNameBox was just blanked, so the period query runs only when SubjectNameBox is
+        ' set, and its object filter is always (1=1).
+        If SubjectNameBox.Text = "" And ObjectNameBox.Text = "" Then Exit Sub
+        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim())
+        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim()) & " order by dwrate desc"
         ExecSQL(pubStrTmp1, True, pubRead2, True, Nothing)
         Do While pubRead2.Read
             PeriodCodeBox.Items.Add(readValue(pubRead2.GetValue(0), ""))
@@ -291,12 +291,12 @@ Public Class BudgetDetailForm
         PeriodBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex) : PeriodCodeBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex)
     End Sub
 
-    Private Sub txtKHBH_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ObjectCodeBox.TextChanged
-        ObjectNameBox.Text = "" : txtKHID.Text = "0" : PeriodBox.Items.Clear() : PeriodCodeBox.Items.Clear()
+    Private Sub SubjectCodeBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubjectCodeBox.TextChanged
+        SubjectNameBox.Text = "" : SubjectIdBox.Text = "0" : PeriodBox.Items.Clear() : PeriodCodeBox.Items.Clear()
         edtForm.Mainds.Tables(myhashTab("MASTTAB")).Clear()
-        If ObjectNameBox.Text = "" And SubjectNameBox.Text = "" Then Exit Sub
-        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim())
-        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim()) & " order by dwrate desc"
+        If SubjectNameBox.Text = "" And ObjectNameBox.Text = "" Then Exit Sub
+        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim())
+        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim()) & " order by dwrate desc"
         ExecSQL(pubStrTmp1, True, pubRead2, True, Nothing)
         Do While pubRead2.Read
             PeriodCodeBox.Items.Add(readValue(pubRead2.GetValue(0), ""))
@@ -311,34 +311,34 @@ Public Class BudgetDetailForm
         PeriodBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex) : PeriodCodeBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex)
     End Sub
 
-    Private Sub txtKHBH_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ObjectCodeBox.DoubleClick
+    Private Sub SubjectCodeBox_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubjectCodeBox.DoubleClick
         Dim aForm As ufrmShowtip = New ufrmShowtip
         aForm.thisCheck = False : aForm.thisImport = True : aForm.thisCondition = True : aForm.thisFilter = ""
 
-        If SubjectNameBox.Text <> "" Then
+        If ObjectNameBox.Text <> "" Then
             ' With the other side chosen, the list keeps only subjects whose SYSBH appears as EXP3
             ' in tbyssysxm for that DAT07N. Otherwise typed text filters EASYCODE, KMBH or KMMC,
             ' unless a name is already set.
-            aForm.thisSql("KMBH 编号,KMMC 预算科目,(case when isnull(ISQMTH,0)=1 then 'T' else 'F' end) 部门对象,MEMO 科目全称,isnull(SYSBH,0) SYSBH", "(SYSBH IN (select isnull(EXP3,0) from tbyssysxm where (isnull(DAT07N,0)=0" & txtKMID.Text.Trim() & ") ))", "order by KMBH") = "tbyssyskm"
+            aForm.thisSql("KMBH 编号,KMMC 预算科目,(case when isnull(ISQMTH,0)=1 then 'T' else 'F' end) 部门对象,MEMO 科目全称,isnull(SYSBH,0) SYSBH", "(SYSBH IN (select isnull(EXP3,0) from tbyssysxm where (isnull(DAT07N,0)=0" & ObjectIdBox.Text.Trim() & ") ))", "order by KMBH") = "tbyssyskm"
         Else
-            aForm.thisSql("KMBH 编号,KMMC 预算科目,(case when isnull(ISQMTH,0)=1 then 'T' else 'F' end) 部门对象,MEMO 科目全称,isnull(SYSBH,0) SYSBH", IIf(ObjectNameBox.Text = "", "((EASYCODE like " & FormatLike(ObjectCodeBox.Text.Trim(), 3) & ") or (KMBH like " & FormatLike(ObjectCodeBox.Text.Trim(), 3) & ") or (KMMC like " & FormatLike(ObjectCodeBox.Text.Trim(), 3) & "))", "(1=1)") & " and (SYSBH not IN (select isnull(EXP3,0) from tbyssyskm ))", "order by KMBH") = "tbyssyskm"
+            aForm.thisSql("KMBH 编号,KMMC 预算科目,(case when isnull(ISQMTH,0)=1 then 'T' else 'F' end) 部门对象,MEMO 科目全称,isnull(SYSBH,0) SYSBH", IIf(SubjectNameBox.Text = "", "((EASYCODE like " & FormatLike(SubjectCodeBox.Text.Trim(), 3) & ") or (KMBH like " & FormatLike(SubjectCodeBox.Text.Trim(), 3) & ") or (KMMC like " & FormatLike(SubjectCodeBox.Text.Trim(), 3) & "))", "(1=1)") & " and (SYSBH not IN (select isnull(EXP3,0) from tbyssyskm ))", "order by KMBH") = "tbyssyskm"
         End If
         ' pubTempHash2 is cleared before the dialog and read from key 1. With several picked rows
         ' the last one wins; with none, the fields stay blank with id 0.
-        aForm.Tag = Me.Tag : pubTempHash2.Clear() : aForm.ShowDialog() : ObjectCodeBox.Text = "" : ObjectNameBox.Text = "" : txtKHID.Text = 0 : Dim drw As DataGridViewRow
+        aForm.Tag = Me.Tag : pubTempHash2.Clear() : aForm.ShowDialog() : SubjectCodeBox.Text = "" : SubjectNameBox.Text = "" : SubjectIdBox.Text = 0 : Dim drw As DataGridViewRow
         For i = 1 To pubTempHash2.Count
             drw = pubTempHash2(i)
-            ' The order matters here as well: assigning ObjectCodeBox.Text runs
-            ' txtKHBH_TextChanged, which clears ObjectNameBox and txtKHID, so those two are set
-            ' afterwards.
-            ObjectCodeBox.Text = drw.Cells("编号").Value.ToString()
-            ObjectCodeBox.Tag = drw.Cells("部门对象").Value.ToString()
-            ObjectNameBox.Text = drw.Cells("预算科目").Value.ToString()
-            txtKHID.Text = drw.Cells("SYSBH").Value.ToString()
+            ' The order matters here as well: assigning SubjectCodeBox.Text runs
+            ' SubjectCodeBox_TextChanged, which clears SubjectNameBox and SubjectIdBox, so those
+            ' two are set afterwards.
+            SubjectCodeBox.Text = drw.Cells("编号").Value.ToString()
+            SubjectCodeBox.Tag = drw.Cells("部门对象").Value.ToString()
+            SubjectNameBox.Text = drw.Cells("预算科目").Value.ToString()
+            SubjectIdBox.Text = drw.Cells("SYSBH").Value.ToString()
         Next
         PeriodBox.Items.Clear() : PeriodCodeBox.Items.Clear()
-        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim())
-        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim()) & " order by dwrate desc"
+        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim())
+        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim()) & " order by dwrate desc"
         ExecSQL(pubStrTmp1, True, pubRead2, True, Nothing)
         Do While pubRead2.Read
             PeriodCodeBox.Items.Add(readValue(pubRead2.GetValue(0), ""))
@@ -353,31 +353,31 @@ Public Class BudgetDetailForm
         PeriodBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex) : PeriodCodeBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex)
         ' This is called directly so RestrictionLabel follows the new list, including being hidden
         ' when no period exists.
-        cmbQJ1_Click(PeriodBox, Nothing)
+        PeriodBox_Click(PeriodBox, Nothing)
     End Sub
 
-    Private Sub txtKMBH_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubjectCodeBox.DoubleClick
+    Private Sub ObjectCodeBox_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ObjectCodeBox.DoubleClick
         Dim aForm As ufrmShowtip = New ufrmShowtip
         aForm.thisCheck = False : aForm.thisImport = True : aForm.thisCondition = True : aForm.thisFilter = ""
-        If ObjectNameBox.Text = "" Then
+        If SubjectNameBox.Text = "" Then
             aForm.thisSql("empbh 编号,empmc 预算对象,(case when isnull(xz,'')='部门预算' then 'T' else 'F' end) 部门对象,empid SYSBH", "", " order by bmid,bmbh,empbh") = "vTbysdeptandemp"
         Else
-            aForm.thisSql("KMBH 编号,KMMC 预算对象,(case when isnull(ISQMTH,0)=1 then 'T' else 'F' end) 部门对象,isnull(DAT07N,0) SYSBH", "(SYSBH IN (select isnull(SYSBH,0) from tbyssysxm where (isnull(EXP3,0)=0" & txtKHID.Text.Trim() & ") ))", "order by KMBH") = "tbyssysxm"
+            aForm.thisSql("KMBH 编号,KMMC 预算对象,(case when isnull(ISQMTH,0)=1 then 'T' else 'F' end) 部门对象,isnull(DAT07N,0) SYSBH", "(SYSBH IN (select isnull(SYSBH,0) from tbyssysxm where (isnull(EXP3,0)=0" & SubjectIdBox.Text.Trim() & ") ))", "order by KMBH") = "tbyssysxm"
         End If
-        aForm.Tag = Me.Tag : pubTempHash2.Clear() : aForm.ShowDialog() : SubjectCodeBox.Text = "" : SubjectNameBox.Text = "" : txtKMID.Text = 0 : Dim drw As DataGridViewRow
+        aForm.Tag = Me.Tag : pubTempHash2.Clear() : aForm.ShowDialog() : ObjectCodeBox.Text = "" : ObjectNameBox.Text = "" : ObjectIdBox.Text = 0 : Dim drw As DataGridViewRow
         For i = 1 To pubTempHash2.Count
             drw = pubTempHash2(i)
-            ' Setting SubjectCodeBox.Text fires txtKMBH_TextChanged, which blanks SubjectNameBox
-            ' and resets txtKMID to "0". The name and id must therefore be set after the code, as
+            ' Setting ObjectCodeBox.Text fires ObjectCodeBox_TextChanged, which blanks ObjectNameBox
+            ' and resets ObjectIdBox to "0". The name and id must therefore be set after the code, as
             ' here, or they would be wiped.
-            SubjectCodeBox.Text = drw.Cells("编号").Value.ToString()
-            SubjectCodeBox.Tag = drw.Cells("部门对象").Value.ToString()
-            SubjectNameBox.Text = drw.Cells("预算对象").Value.ToString()
-            txtKMID.Text = drw.Cells("SYSBH").Value.ToString()
+            ObjectCodeBox.Text = drw.Cells("编号").Value.ToString()
+            ObjectCodeBox.Tag = drw.Cells("部门对象").Value.ToString()
+            ObjectNameBox.Text = drw.Cells("预算对象").Value.ToString()
+            ObjectIdBox.Text = drw.Cells("SYSBH").Value.ToString()
         Next
         PeriodBox.Items.Clear() : PeriodCodeBox.Items.Clear()
-        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim())
-        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(SubjectNameBox.Text = "", "(1=1)", "dat07n=0" & txtKMID.Text.Trim()) & IIf(ObjectNameBox.Text = "", " and (1=1)", " and exp3=0" & txtKHID.Text.Trim()) & " order by dwrate desc"
+        pubStrTmp1 = " select distinct dwrate,hswb from tbyssysxm where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim())
+        pubStrTmp1 += " union select distinct dwrate,hswb from tbyssysxmjz where " & IIf(ObjectNameBox.Text = "", "(1=1)", "dat07n=0" & ObjectIdBox.Text.Trim()) & IIf(SubjectNameBox.Text = "", " and (1=1)", " and exp3=0" & SubjectIdBox.Text.Trim()) & " order by dwrate desc"
         ExecSQL(pubStrTmp1, True, pubRead2, True, Nothing)
         Do While pubRead2.Read
             PeriodCodeBox.Items.Add(readValue(pubRead2.GetValue(0), ""))
@@ -390,36 +390,36 @@ Public Class BudgetDetailForm
             End If
         Loop
         PeriodBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex) : PeriodCodeBox.SelectedIndex = IIf(PeriodBox.Items.Count > 0, 0, PeriodBox.SelectedIndex)
-        cmbQJ1_Click(PeriodBox, Nothing)
+        PeriodBox_Click(PeriodBox, Nothing)
     End Sub
 
-    Private Sub txtKHBH_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ObjectCodeBox.KeyDown
-        If e.KeyCode = Keys.Enter Then txtKHBH_DoubleClick(ObjectCodeBox, e)
+    Private Sub SubjectCodeBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SubjectCodeBox.KeyDown
+        If e.KeyCode = Keys.Enter Then SubjectCodeBox_DoubleClick(SubjectCodeBox, e)
     End Sub
 
-    Private Sub txtKMBH_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SubjectCodeBox.KeyDown
-        If e.KeyCode = Keys.Enter Then txtKMBH_DoubleClick(SubjectCodeBox, e)
+    Private Sub ObjectCodeBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ObjectCodeBox.KeyDown
+        If e.KeyCode = Keys.Enter Then ObjectCodeBox_DoubleClick(ObjectCodeBox, e)
     End Sub
 
-    Private Sub cmbQJ1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PeriodBox.SelectedIndexChanged
+    Private Sub PeriodBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PeriodBox.SelectedIndexChanged
         ' This keeps PeriodCodeBox on the same index, since oInitData reads the period code from
         ' PeriodCodeBox.Text.
-        PeriodCodeBox.SelectedIndex = PeriodBox.SelectedIndex : cmbQJ1_Click(PeriodBox, Nothing)
+        PeriodCodeBox.SelectedIndex = PeriodBox.SelectedIndex : PeriodBox_Click(PeriodBox, Nothing)
     End Sub
 
     ''' <summary>
-    ''' SelectSubjectButton opens the ObjectCodeBox lookup. That row sits beside the 预算科目 label and
-    ''' lists tbyssyskm subjects. btnXdx_Click below does the reverse for the 报销对象 row.
+    ''' SelectSubjectButton opens the SubjectCodeBox lookup, the row beside the 预算科目 label that
+    ''' lists tbyssyskm subjects. SelectObjectButton_Click below does the same for the 报销对象 row.
     ''' </summary>
-    Private Sub btnXkm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectSubjectButton.Click
-        txtKHBH_DoubleClick(ObjectCodeBox, e)
+    Private Sub SelectSubjectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectSubjectButton.Click
+        SubjectCodeBox_DoubleClick(SubjectCodeBox, e)
     End Sub
 
-    Private Sub btnXdx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectObjectButton.Click
-        txtKMBH_DoubleClick(SubjectCodeBox, e)
+    Private Sub SelectObjectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectObjectButton.Click
+        ObjectCodeBox_DoubleClick(ObjectCodeBox, e)
     End Sub
 
-    Private Sub cmbQJ1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeriodBox.Click
+    Private Sub PeriodBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeriodBox.Click
         Dim strTmp As String = ""
         RestrictionLabel.Visible = PeriodBox.Text.Trim() <> ""
         ' The last two characters of the display text, as built in the period loops, pick the

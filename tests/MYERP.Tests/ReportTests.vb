@@ -83,11 +83,11 @@ Public Class ReportTests
 
         Pick("编号", "660101")
         frm.SelectSubjectButton.PerformClick()
-        Assert.Equal("国内差旅", frm.ObjectNameBox.Text)
+        Assert.Equal("国内差旅", frm.SubjectNameBox.Text)
         Assert.Equal("2026年12月份", frm.PeriodBox.Text)
         Pick("编号", "D01")
         frm.SelectObjectButton.PerformClick()
-        Assert.Equal("财务部", frm.SubjectNameBox.Text)
+        Assert.Equal("财务部", frm.ObjectNameBox.Text)
         frm.PeriodBox.SelectedIndex = 0
         frm.btnFind.PerformClick()
         Dim lines As DataRow() = frm.DsMain.Tables("vTbysledger").Select("", "PZRQ")
