@@ -223,7 +223,7 @@ Public Class BudgetAccountBalanceForm
         If e.KeyCode = Keys.Enter Then Call addCount()
     End Sub
 
-    Private Sub dgvHint_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         If dgvView.Rows.Count < 2 Then Exit Sub
         If Not dgvView.Rows(e.RowIndex).Cells("SHJG") Is Nothing And Not dgvView.Rows(e.RowIndex).Cells("PSYSBH") Is Nothing Then
             If dgvView.Rows(e.RowIndex).Cells("PSYSBH").Value > 0 Then

@@ -86,7 +86,7 @@ Public Class BudgetDetailForm
     ''' 刷新
     ''' </summary>
     Friend Overrides Function oRefresh() As Boolean
-        ufrmYsXmmxb_Load(Nothing, Nothing)
+        BudgetDetailForm_Load(Nothing, Nothing)
         Return True
     End Function
 
@@ -162,7 +162,7 @@ Public Class BudgetDetailForm
         End Try
     End Sub
 
-    Private Sub ufrmYsXmmxb_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub BudgetDetailForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         tvData.Nodes.Clear()
         ' Each node text begins with a bracketed code, which tvData_AfterSelect parses into the
         ' TYPBH filter.
@@ -182,7 +182,7 @@ Public Class BudgetDetailForm
         addCount()
     End Sub
 
-    Private Sub ufrmYsXmmxb_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub BudgetDetailForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         dat1.Value = Date.Today : dat2.Value = Date.Today
         ' Both date pickers show only the year.
         dat1.CustomFormat = "yyyy" : dat2.CustomFormat = "yyyy"
@@ -206,7 +206,7 @@ Public Class BudgetDetailForm
     Private Sub TextBox1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         If e.KeyCode = Keys.Enter Then addCount()
     End Sub
-    Private Sub dgvHint_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         If dgvView.Rows.Count < 2 Then
         Else
         End If

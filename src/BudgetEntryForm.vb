@@ -35,7 +35,7 @@ Public Class BudgetEntryForm
         Return True
     End Function
     Friend Overrides Function oRefresh() As Boolean
-        ufrmCwXmye_Load(Nothing, Nothing)
+        BudgetEntryForm_Load(Nothing, Nothing)
         Return True
     End Function
     Friend Overrides Function oPrtData(Optional ByVal intStart As Integer = 10) As Boolean
@@ -177,7 +177,7 @@ Public Class BudgetEntryForm
         Return True
     End Function
 
-    Private Sub ufrmCwXmye_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub BudgetEntryForm_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
         tvData.Nodes.Clear()
         lb2T.Text = readValue(IIf(readValue(Me.Tag, "") = "250030", "超出预算", "往来与总账不平衡"), ShowTyp)
         lbBBBQ.Text = readValue(IIf(readValue(Me.Tag, "") = "250030", "本期预算", "期初金额"), ShowTyp)
@@ -249,7 +249,7 @@ Public Class BudgetEntryForm
 
     End Sub
 
-    Private Sub ufrmCwXmye_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub BudgetEntryForm_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         dgvView.isMergeModel = True
     End Sub
     Private Sub addCount()
@@ -275,7 +275,7 @@ Public Class BudgetEntryForm
         End If
     End Sub
 
-    Private Sub dgvHint_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         Dim intRowCou As Integer
         intRowCou = dgvView.Rows.Count
         If intRowCou < 1 Then Return

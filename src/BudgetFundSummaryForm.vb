@@ -259,7 +259,7 @@ Public Class BudgetFundSummaryForm
     Private Sub TextBox1_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         If (e.KeyCode = Keys.Enter) Then addCount()
     End Sub
-    Private Sub dgvHint_CellFormatting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
     End Sub
     Private Sub chkHide_Click(sender As Object, e As System.EventArgs) Handles chkHide.Click
         pnlTree.Visible = chkHide.Checked

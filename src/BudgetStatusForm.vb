@@ -298,7 +298,7 @@ Public Class BudgetStatusForm
         End If
     End Sub
 
-    Private Sub dgvHint_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         ' Formatting is skipped when the grid holds fewer than two rows.
         If dgvView.Rows.Count < 2 Then Exit Sub
         If Not (dgvView.Rows(e.RowIndex).Cells("DAT02") Is Nothing) And Not (dgvView.Rows(e.RowIndex).Cells("DAT11") Is Nothing) And Not (dgvView.Rows(e.RowIndex).Cells("DAT12") Is Nothing) Then

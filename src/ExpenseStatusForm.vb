@@ -101,7 +101,7 @@ Public Class ExpenseStatusForm
         Return True
     End Function
     Friend Overrides Function oRefresh() As Boolean
-        ufrmYsXmyeb_Y_Load(Nothing, Nothing)
+        ExpenseStatusForm_Load(Nothing, Nothing)
         Return True
     End Function
     Friend Overrides Function oPrtData(Optional ByVal intStart As Integer = 10) As Boolean
@@ -136,7 +136,7 @@ Public Class ExpenseStatusForm
         End Try
     End Sub
 
-    Private Sub ufrmYsXmyeb_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub ExpenseStatusForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ReadNode(tvData.Nodes, 0, "vdepartments", "")
         If tvData.GetNodeCount(True) > 0 Then
             ReadChild(tvData.Nodes, 0, "vdepartments")
@@ -173,7 +173,7 @@ Public Class ExpenseStatusForm
 
     End Sub
 
-    Private Sub ufrmYsXmyeb_Y_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ExpenseStatusForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         dat1.Value = Date.Today
         dat2.Value = Date.Today
         ' Only the year is shown; the dat1 and dat2 text becomes the year prefix of the period
@@ -247,7 +247,7 @@ Public Class ExpenseStatusForm
         End If
     End Sub
 
-    Private Sub dgvHint_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         ' The last grid row is skipped because addCount appends the totals row last. A grid with
         ' one row or fewer gets no colouring.
         If dgvView.Rows.Count <= 1 Or e.RowIndex = dgvView.Rows.Count - 1 Then Exit Sub
@@ -340,7 +340,7 @@ Public Class ExpenseStatusForm
         End If
     End Sub
 
-    Private Sub cmbFZHS_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeriodComboBox.SelectedIndexChanged
+    Private Sub PeriodComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeriodComboBox.SelectedIndexChanged
         ' Both combos are filled in parallel from the same tbsystyp rows, each with its blank
         ' entry last, so one index gives a period and its type.
         PeriodTypeComboBox.SelectedIndex = PeriodComboBox.SelectedIndex
@@ -388,7 +388,7 @@ Public Class ExpenseStatusForm
         Num2.Visible = (Num2.Maximum > 1)
     End Sub
 
-    Private Sub rbBM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartmentRadio.Click, SubjectRadio.Click
+    Private Sub DepartmentRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartmentRadio.Click, SubjectRadio.Click
         Dim objT As TreeNode, strT As String
         chkHide.Checked = True
         chkHide_Click(chkHide, e)
@@ -449,7 +449,7 @@ Public Class ExpenseStatusForm
         ufrmT.Dispose()
     End Sub
 
-    Private Sub datM1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MonthStartPicker.ValueChanged
+    Private Sub MonthStartPicker_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MonthStartPicker.ValueChanged
 
     End Sub
 
@@ -457,7 +457,7 @@ Public Class ExpenseStatusForm
 
     End Sub
 
-    Private Sub chkM_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MonthRangeCheck.Click
+    Private Sub MonthRangeCheck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MonthRangeCheck.Click
         MonthStartPicker.Visible = MonthRangeCheck.Checked
         MonthEndPicker.Visible = MonthRangeCheck.Checked
         Num3.Visible = MonthRangeCheck.Checked
@@ -467,7 +467,7 @@ Public Class ExpenseStatusForm
         ToMonthLabel.Visible = MonthRangeCheck.Checked
     End Sub
 
-    Private Sub txtBWB_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles AmountFilterBox.KeyPress
+    Private Sub AmountFilterBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles AmountFilterBox.KeyPress
         ' Digits, backspace, one '.' and one '-' are allowed anywhere in the text. Paste is off in
         ' the designer. A typed value such as "5-" fails the parse in oInitData and adds no amount
         ' filter.

@@ -59,7 +59,7 @@ Public Class FundBudgetSummaryForm
     End Function
 
     Friend Overrides Function oRefresh() As Boolean
-        ufrmYsKmyeb_X_Load(Nothing, Nothing)
+        FundBudgetSummaryForm_Load(Nothing, Nothing)
         Return True
     End Function
 
@@ -120,7 +120,7 @@ Public Class FundBudgetSummaryForm
 
     End Sub
 
-    Private Sub ufrmYsKmyeb_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FundBudgetSummaryForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         dgvView.MergeColumnNames.Add("TYPBH")
         dgvView.MergeColumnNames.Add("TYPNAM")
@@ -150,7 +150,7 @@ Public Class FundBudgetSummaryForm
     End Sub
 
 
-    Private Sub ufrmYsKmyeb_X_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FundBudgetSummaryForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         dat1.Value = Today.AddDays(-(Today.Day - 1))
         dat2.Value = Today
@@ -246,7 +246,7 @@ Public Class FundBudgetSummaryForm
         If e.KeyCode = Keys.Enter Then addCount()
     End Sub
 
-    Private Sub dgvHint_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
 
         If dgvView.Rows.Count < 2 Then Exit Sub
 

@@ -37,7 +37,7 @@ Public Class PettyCashSettlementForm
 
     Friend Overrides Function oRefresh() As Boolean
         '重载函数
-        ufrmCwJkye_Load(Nothing, Nothing)
+        PettyCashSettlementForm_Load(Nothing, Nothing)
         Return True
     End Function
 
@@ -95,7 +95,7 @@ Public Class PettyCashSettlementForm
         Return False
     End Function
 
-    Private Sub ufrmCwJkye_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub PettyCashSettlementForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         tvData.Nodes.Clear()
         DepartmentRadio.Visible = readValue(Me.Tag, "") = "250110" '部门账本生成隐藏
         AccountRadio.Visible = readValue(Me.Tag, "") = "250110" '科目账本生成隐藏
@@ -155,7 +155,7 @@ Public Class PettyCashSettlementForm
     End Sub
 
 
-    Private Sub ufrmCwJkye_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub PettyCashSettlementForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         SettlementGrid.isMergeModel = True
         dgvView.isMergeModel = True
     End Sub
@@ -230,7 +230,7 @@ Public Class PettyCashSettlementForm
         End If
     End Sub
 
-    Private Sub dgvHint_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         If dgvView.Rows.Count < 2 Or e.RowIndex = dgvView.RowCount - 1 Then
             Return
         End If
@@ -312,7 +312,7 @@ Public Class PettyCashSettlementForm
         End If
     End Sub
 
-    Private Sub rbBM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartmentRadio.Click, AccountRadio.Click
+    Private Sub DepartmentRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartmentRadio.Click, AccountRadio.Click
         Dim NodeP As TreeNode
         chkHide.Checked = True
         chkHide_Click(chkHide, e)
@@ -491,7 +491,7 @@ Public Class PettyCashSettlementForm
         xfrm.vSYSBH = SettlementGrid.CurrentRow.Cells("SYSBH").Value
         xfrm.vMONTH = SettlementGrid.CurrentRow.Cells("YER").Value
         xfrm.ShowDialog()
-        btn0_Click(CurrentMonthButton, e)
+        CurrentMonthButton_Click(CurrentMonthButton, e)
         edtForm.Mainds.Tables(myhashTab!MASTTAB).Clear()
         edtForm.MainAdpt.Fill(edtForm.Mainds, myhashTab!MASTTAB)
         If dgvView.RowCount > 0 Then
@@ -501,7 +501,7 @@ Public Class PettyCashSettlementForm
     Private intNumber As Integer = 0
     Private strNumber As String = ""
     Private strDefsel As String = ""
-    Private Sub btn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviousMonthButton.Click
+    Private Sub PreviousMonthButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviousMonthButton.Click
         Dim treebm As String, iYer As String, iYer1 As String
         If edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim) Is Nothing = False Then
             edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim).Clear()
@@ -543,7 +543,7 @@ Public Class PettyCashSettlementForm
         AllMonthsButton.FlatStyle = FlatStyle.Standard
     End Sub
 
-    Private Sub btn2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextMonthButton.Click
+    Private Sub NextMonthButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextMonthButton.Click
         Dim treebm As String, iYer As String, iYer1 As String
         If edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim) Is Nothing = False Then
             edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim).Clear()
@@ -585,7 +585,7 @@ Public Class PettyCashSettlementForm
         AllMonthsButton.FlatStyle = FlatStyle.Standard
     End Sub
 
-    Private Sub btn0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentMonthButton.Click
+    Private Sub CurrentMonthButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentMonthButton.Click
         Dim treebm As String
         If edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim) Is Nothing = False Then
             edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim).Clear()
@@ -616,7 +616,7 @@ Public Class PettyCashSettlementForm
         AllMonthsButton.FlatStyle = FlatStyle.Standard
     End Sub
 
-    Private Sub btn3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllMonthsButton.Click
+    Private Sub AllMonthsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllMonthsButton.Click
         Dim treebm As String
         If edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim) Is Nothing = False Then
             edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim).Clear()

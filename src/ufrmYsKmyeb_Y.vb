@@ -29,7 +29,7 @@ Public Class ufrmYsKmyeb_Y
             NW.AcceptChanges()
         End If
     End Sub
-    Private Sub ufrmYsKmyeb_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub ufrmYsKmyeb_Y_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         dgvView.MergeColumnNames.Add("TYPBH")
         dgvView.MergeColumnNames.Add("TYPNAM")
 
@@ -222,7 +222,7 @@ Public Class ufrmYsKmyeb_Y
 #End Region
 
 #Region "特效"
-    Private Sub dgvHint_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
+    Private Sub dgvView_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvView.CellFormatting
         ' With fewer than two rows, nothing is formatted.
         If dgvView.Rows.Count < 2 Then Exit Sub
         If Not (dgvView.Rows(e.RowIndex).Cells("SHJG") Is Nothing) And Not (dgvView.Rows(e.RowIndex).Cells("PSYSBH") Is Nothing) Then
