@@ -27,7 +27,7 @@ Partial Class BudgetDetailForm
         Me.selCommand = New System.Data.OleDb.OleDbCommand()
         Me.updCommand = New System.Data.OleDb.OleDbCommand()
         Me.DsMain = New MYERP.dsLibrary()
-        Me.ImageList = New System.Windows.Forms.ImageList(Me.components)
+        Me.img = New System.Windows.Forms.ImageList(Me.components)
         Me.chkHide = New System.Windows.Forms.CheckBox()
         Me.tvData = New System.Windows.Forms.TreeView()
         Me.LevelNumeric = New System.Windows.Forms.NumericUpDown()
@@ -218,14 +218,14 @@ Partial Class BudgetDetailForm
         Me.DsMain.DataSetName = "dsMain"
         Me.DsMain.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
         '
-        'ImageList
+        'img
         '
-        Me.ImageList.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.ImageList.TransparentColor = System.Drawing.Color.Black
-        Me.ImageList.Images.SetKeyName(0, "one.ico")
-        Me.ImageList.Images.SetKeyName(1, "second.ico")
-        Me.ImageList.Images.SetKeyName(2, "third.ico")
-        Me.ImageList.Images.SetKeyName(3, "four.ico")
+        Me.img.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.img.TransparentColor = System.Drawing.Color.Black
+        Me.img.Images.SetKeyName(0, "one.ico")
+        Me.img.Images.SetKeyName(1, "second.ico")
+        Me.img.Images.SetKeyName(2, "third.ico")
+        Me.img.Images.SetKeyName(3, "four.ico")
         '
         'chkHide
         '
@@ -248,7 +248,7 @@ Partial Class BudgetDetailForm
         Me.tvData.FullRowSelect = True
         Me.tvData.HideSelection = False
         Me.tvData.ImageIndex = 0
-        Me.tvData.ImageList = Me.ImageList
+        Me.tvData.ImageList = Me.img
         Me.tvData.Indent = 30
         Me.tvData.ItemHeight = 30
         Me.tvData.Location = New System.Drawing.Point(0, 0)
@@ -428,7 +428,7 @@ Partial Class BudgetDetailForm
     Friend WithEvents selCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents updCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents DsMain As MYERP.dsLibrary
-    Friend WithEvents ImageList As System.Windows.Forms.ImageList
+    Friend WithEvents img As System.Windows.Forms.ImageList
     Friend WithEvents chkHide As System.Windows.Forms.CheckBox
     Friend WithEvents tvData As System.Windows.Forms.TreeView
     Friend WithEvents LevelLabel As System.Windows.Forms.Label

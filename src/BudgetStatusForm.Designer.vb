@@ -27,7 +27,7 @@ Partial Class BudgetStatusForm
         Me.selCommand = New System.Data.OleDb.OleDbCommand()
         Me.updCommand = New System.Data.OleDb.OleDbCommand()
         Me.DsMain = New MYERP.dsLibrary()
-        Me.TreeImages = New System.Windows.Forms.ImageList(Me.components)
+        Me.img = New System.Windows.Forms.ImageList(Me.components)
         Me.chkHide = New System.Windows.Forms.CheckBox()
         Me.DebitTotalBox = New System.Windows.Forms.TextBox()
         Me.CreditTotalBox = New System.Windows.Forms.TextBox()
@@ -250,14 +250,14 @@ Partial Class BudgetStatusForm
         Me.DsMain.DataSetName = "dsMain"
         Me.DsMain.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
         '
-        'TreeImages
+        'img
         '
-        Me.TreeImages.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.TreeImages.TransparentColor = System.Drawing.Color.Black
-        Me.TreeImages.Images.SetKeyName(0, "one.ico")
-        Me.TreeImages.Images.SetKeyName(1, "second.ico")
-        Me.TreeImages.Images.SetKeyName(2, "third.ico")
-        Me.TreeImages.Images.SetKeyName(3, "four.ico")
+        Me.img.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.img.TransparentColor = System.Drawing.Color.Black
+        Me.img.Images.SetKeyName(0, "one.ico")
+        Me.img.Images.SetKeyName(1, "second.ico")
+        Me.img.Images.SetKeyName(2, "third.ico")
+        Me.img.Images.SetKeyName(3, "four.ico")
         '
         'chkHide
         '
@@ -485,7 +485,7 @@ Partial Class BudgetStatusForm
         Me.tvData.FullRowSelect = True
         Me.tvData.HideSelection = False
         Me.tvData.ImageIndex = 0
-        Me.tvData.ImageList = Me.TreeImages
+        Me.tvData.ImageList = Me.img
         Me.tvData.Indent = 24
         Me.tvData.ItemHeight = 24
         Me.tvData.Location = New System.Drawing.Point(0, 0)
@@ -664,7 +664,7 @@ Partial Class BudgetStatusForm
     Friend WithEvents selCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents updCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents DsMain As MYERP.dsLibrary
-    Friend WithEvents TreeImages As System.Windows.Forms.ImageList
+    Friend WithEvents img As System.Windows.Forms.ImageList
     Friend WithEvents chkHide As System.Windows.Forms.CheckBox
     Friend WithEvents DebitTotalBox As System.Windows.Forms.TextBox
     Friend WithEvents CreditTotalBox As System.Windows.Forms.TextBox

@@ -27,7 +27,7 @@ Partial Class ExpenseStatusForm
         Me.selCommand = New System.Data.OleDb.OleDbCommand()
         Me.updCommand = New System.Data.OleDb.OleDbCommand()
         Me.DsMain = New MYERP.dsLibrary()
-        Me.ItemIcons = New System.Windows.Forms.ImageList(Me.components)
+        Me.img = New System.Windows.Forms.ImageList(Me.components)
         Me.chkHide = New System.Windows.Forms.CheckBox()
         Me.OpeningCreditBox = New System.Windows.Forms.TextBox()
         Me.OpeningDebitBox = New System.Windows.Forms.TextBox()
@@ -276,14 +276,14 @@ Partial Class ExpenseStatusForm
         Me.DsMain.DataSetName = "dsMain"
         Me.DsMain.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
         '
-        'ItemIcons
+        'img
         '
-        Me.ItemIcons.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.ItemIcons.TransparentColor = System.Drawing.Color.Black
-        Me.ItemIcons.Images.SetKeyName(0, "one.ico")
-        Me.ItemIcons.Images.SetKeyName(1, "second.ico")
-        Me.ItemIcons.Images.SetKeyName(2, "third.ico")
-        Me.ItemIcons.Images.SetKeyName(3, "four.ico")
+        Me.img.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.img.TransparentColor = System.Drawing.Color.Black
+        Me.img.Images.SetKeyName(0, "one.ico")
+        Me.img.Images.SetKeyName(1, "second.ico")
+        Me.img.Images.SetKeyName(2, "third.ico")
+        Me.img.Images.SetKeyName(3, "four.ico")
         '
         'chkHide
         '
@@ -589,7 +589,7 @@ Partial Class ExpenseStatusForm
         Me.tvData.FullRowSelect = True
         Me.tvData.HideSelection = False
         Me.tvData.ImageIndex = 0
-        Me.tvData.ImageList = Me.ItemIcons
+        Me.tvData.ImageList = Me.img
         Me.tvData.Indent = 24
         Me.tvData.ItemHeight = 24
         Me.tvData.Location = New System.Drawing.Point(0, 0)
@@ -757,7 +757,7 @@ Partial Class ExpenseStatusForm
     Friend WithEvents selCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents updCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents DsMain As MYERP.dsLibrary
-    Friend WithEvents ItemIcons As System.Windows.Forms.ImageList
+    Friend WithEvents img As System.Windows.Forms.ImageList
     Friend WithEvents chkHide As System.Windows.Forms.CheckBox
     Friend WithEvents OpeningCreditBox As System.Windows.Forms.TextBox
     Friend WithEvents OpeningDebitBox As System.Windows.Forms.TextBox

@@ -27,7 +27,7 @@ Partial Class FundBudgetSummaryForm
         Me.selCommand = New System.Data.OleDb.OleDbCommand
         Me.updCommand = New System.Data.OleDb.OleDbCommand
         Me.DsMain = New MYERP.dsLibrary
-        Me.TreeIcons = New System.Windows.Forms.ImageList(Me.components)
+        Me.img = New System.Windows.Forms.ImageList(Me.components)
         Me.chkHide = New System.Windows.Forms.CheckBox
         Me.tvData = New System.Windows.Forms.TreeView
         Me.CreditTotalBox = New System.Windows.Forms.TextBox
@@ -217,14 +217,14 @@ Partial Class FundBudgetSummaryForm
         Me.DsMain.DataSetName = "dsMain"
         Me.DsMain.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
         '
-        'TreeIcons
+        'img
         '
-        Me.TreeIcons.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.TreeIcons.TransparentColor = System.Drawing.Color.Black
-        Me.TreeIcons.Images.SetKeyName(0, "one.ico")
-        Me.TreeIcons.Images.SetKeyName(1, "second.ico")
-        Me.TreeIcons.Images.SetKeyName(2, "third.ico")
-        Me.TreeIcons.Images.SetKeyName(3, "four.ico")
+        Me.img.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.img.TransparentColor = System.Drawing.Color.Black
+        Me.img.Images.SetKeyName(0, "one.ico")
+        Me.img.Images.SetKeyName(1, "second.ico")
+        Me.img.Images.SetKeyName(2, "third.ico")
+        Me.img.Images.SetKeyName(3, "four.ico")
         '
         'chkHide
         '
@@ -248,7 +248,7 @@ Partial Class FundBudgetSummaryForm
         Me.tvData.FullRowSelect = True
         Me.tvData.HideSelection = False
         Me.tvData.ImageIndex = 0
-        Me.tvData.ImageList = Me.TreeIcons
+        Me.tvData.ImageList = Me.img
         Me.tvData.Indent = 24
         Me.tvData.ItemHeight = 24
         Me.tvData.Location = New System.Drawing.Point(0, 0)
@@ -419,7 +419,7 @@ Partial Class FundBudgetSummaryForm
     Friend WithEvents selCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents updCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents DsMain As MYERP.dsLibrary
-    Friend WithEvents TreeIcons As System.Windows.Forms.ImageList
+    Friend WithEvents img As System.Windows.Forms.ImageList
     Friend WithEvents chkHide As System.Windows.Forms.CheckBox
     Friend WithEvents tvData As System.Windows.Forms.TreeView
     Friend WithEvents CreditTotalBox As System.Windows.Forms.TextBox

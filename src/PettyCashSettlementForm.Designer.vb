@@ -27,7 +27,7 @@ Partial Class PettyCashSettlementForm
       Me.selCommand = New System.Data.OleDb.OleDbCommand
       Me.updCommand = New System.Data.OleDb.OleDbCommand
       Me.DsMain = New MYERP.dsLibrary
-      Me.TreeImages = New System.Windows.Forms.ImageList(Me.components)
+      Me.img = New System.Windows.Forms.ImageList(Me.components)
       Me.chkHide = New System.Windows.Forms.CheckBox
       Me.tvData = New System.Windows.Forms.TreeView
       Me.DepartmentRadio = New System.Windows.Forms.RadioButton
@@ -43,7 +43,7 @@ Partial Class PettyCashSettlementForm
       Me.Label3 = New System.Windows.Forms.Label
       Me.Label2 = New System.Windows.Forms.Label
       Me.Button10 = New System.Windows.Forms.Button
-      Me.SettlementGrid = New MYERP.ufrmRepOne.RowMergeView
+      Me.dgvJSD = New MYERP.ufrmRepOne.RowMergeView
       Me.adpMain = New System.Data.OleDb.OleDbDataAdapter
       Me.OleDbCommand5 = New System.Data.OleDb.OleDbCommand
       Me.pnlHint = New System.Windows.Forms.Panel
@@ -69,7 +69,7 @@ Partial Class PettyCashSettlementForm
       Me.pnlBottom.SuspendLayout()
       CType(Me.DsMain, System.ComponentModel.ISupportInitialize).BeginInit()
       Me.TabPage2.SuspendLayout()
-      CType(Me.SettlementGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+      CType(Me.dgvJSD, System.ComponentModel.ISupportInitialize).BeginInit()
       Me.pnlHint.SuspendLayout()
       Me.SuspendLayout()
       '
@@ -93,7 +93,7 @@ Partial Class PettyCashSettlementForm
       '
       'pnlBottomts
       '
-      Me.pnlBottomts.Controls.Add(Me.SettlementGrid)
+      Me.pnlBottomts.Controls.Add(Me.dgvJSD)
       Me.pnlBottomts.Controls.Add(Me.pnlHint)
       Me.pnlBottomts.Location = New System.Drawing.Point(3, 154)
       Me.pnlBottomts.Size = New System.Drawing.Size(899, 234)
@@ -190,14 +190,14 @@ Partial Class PettyCashSettlementForm
       Me.DsMain.DataSetName = "dsMain"
       Me.DsMain.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
       '
-      'TreeImages
+      'img
       '
-      Me.TreeImages.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
-      Me.TreeImages.TransparentColor = System.Drawing.Color.Black
-      Me.TreeImages.Images.SetKeyName(0, "one.ico")
-      Me.TreeImages.Images.SetKeyName(1, "second.ico")
-      Me.TreeImages.Images.SetKeyName(2, "third.ico")
-      Me.TreeImages.Images.SetKeyName(3, "four.ico")
+      Me.img.ImageStream = CType(resources.GetObject("img.ImageStream"), System.Windows.Forms.ImageListStreamer)
+      Me.img.TransparentColor = System.Drawing.Color.Black
+      Me.img.Images.SetKeyName(0, "one.ico")
+      Me.img.Images.SetKeyName(1, "second.ico")
+      Me.img.Images.SetKeyName(2, "third.ico")
+      Me.img.Images.SetKeyName(3, "four.ico")
       '
       'chkHide
       '
@@ -220,7 +220,7 @@ Partial Class PettyCashSettlementForm
       Me.tvData.FullRowSelect = True
       Me.tvData.HideSelection = False
       Me.tvData.ImageIndex = 0
-      Me.tvData.ImageList = Me.TreeImages
+      Me.tvData.ImageList = Me.img
       Me.tvData.Indent = 24
       Me.tvData.ItemHeight = 24
       Me.tvData.Location = New System.Drawing.Point(0, 0)
@@ -384,25 +384,25 @@ Partial Class PettyCashSettlementForm
       Me.Button10.Text = "还款与报销结算"
       Me.Button10.UseVisualStyleBackColor = True
       '
-      'SettlementGrid
+      'dgvJSD
       '
-      Me.SettlementGrid.AllowUserToAddRows = False
-      Me.SettlementGrid.AllowUserToOrderColumns = True
-      Me.SettlementGrid.BackgroundColor = System.Drawing.SystemColors.ControlLight
-      Me.SettlementGrid.BorderStyle = System.Windows.Forms.BorderStyle.None
-      Me.SettlementGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-      Me.SettlementGrid.ContextMenuStrip = Me.cmsMenu
-      Me.SettlementGrid.Dock = System.Windows.Forms.DockStyle.Fill
-      Me.SettlementGrid.GridColor = System.Drawing.SystemColors.ActiveBorder
-      Me.SettlementGrid.isMergeModel = False
-      Me.SettlementGrid.Location = New System.Drawing.Point(198, 0)
-      Me.SettlementGrid.MergeColumnHeaderBackColor = System.Drawing.SystemColors.Control
-      Me.SettlementGrid.MergeColumnNames = CType(resources.GetObject("dgvJSD.MergeColumnNames"), System.Collections.Generic.List(Of String))
-      Me.SettlementGrid.Name = "SettlementGrid"
-      Me.SettlementGrid.RowTemplate.Height = 23
-      Me.SettlementGrid.ShowCellToolTips = False
-      Me.SettlementGrid.Size = New System.Drawing.Size(701, 234)
-      Me.SettlementGrid.TabIndex = 3
+      Me.dgvJSD.AllowUserToAddRows = False
+      Me.dgvJSD.AllowUserToOrderColumns = True
+      Me.dgvJSD.BackgroundColor = System.Drawing.SystemColors.ControlLight
+      Me.dgvJSD.BorderStyle = System.Windows.Forms.BorderStyle.None
+      Me.dgvJSD.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+      Me.dgvJSD.ContextMenuStrip = Me.cmsMenu
+      Me.dgvJSD.Dock = System.Windows.Forms.DockStyle.Fill
+      Me.dgvJSD.GridColor = System.Drawing.SystemColors.ActiveBorder
+      Me.dgvJSD.isMergeModel = False
+      Me.dgvJSD.Location = New System.Drawing.Point(198, 0)
+      Me.dgvJSD.MergeColumnHeaderBackColor = System.Drawing.SystemColors.Control
+      Me.dgvJSD.MergeColumnNames = CType(resources.GetObject("dgvJSD.MergeColumnNames"), System.Collections.Generic.List(Of String))
+      Me.dgvJSD.Name = "dgvJSD"
+      Me.dgvJSD.RowTemplate.Height = 23
+      Me.dgvJSD.ShowCellToolTips = False
+      Me.dgvJSD.Size = New System.Drawing.Size(701, 234)
+      Me.dgvJSD.TabIndex = 3
       '
       'adpMain
       '
@@ -626,7 +626,7 @@ Partial Class PettyCashSettlementForm
       CType(Me.DsMain, System.ComponentModel.ISupportInitialize).EndInit()
       Me.TabPage2.ResumeLayout(False)
       Me.TabPage2.PerformLayout()
-      CType(Me.SettlementGrid, System.ComponentModel.ISupportInitialize).EndInit()
+      CType(Me.dgvJSD, System.ComponentModel.ISupportInitialize).EndInit()
       Me.pnlHint.ResumeLayout(False)
       Me.pnlHint.PerformLayout()
       Me.ResumeLayout(False)
@@ -638,7 +638,7 @@ Partial Class PettyCashSettlementForm
     Friend WithEvents selCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents updCommand As System.Data.OleDb.OleDbCommand
     Friend WithEvents DsMain As MYERP.dsLibrary
-    Friend WithEvents TreeImages As System.Windows.Forms.ImageList
+    Friend WithEvents img As System.Windows.Forms.ImageList
     Friend WithEvents chkHide As System.Windows.Forms.CheckBox
     Friend WithEvents tvData As System.Windows.Forms.TreeView
     Friend WithEvents AccountRadio As System.Windows.Forms.RadioButton
@@ -654,7 +654,7 @@ Partial Class PettyCashSettlementForm
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Button10 As System.Windows.Forms.Button
-    Friend WithEvents SettlementGrid As MYERP.ufrmRepOne.RowMergeView
+    Friend WithEvents dgvJSD As MYERP.ufrmRepOne.RowMergeView
     Friend WithEvents adpMain As System.Data.OleDb.OleDbDataAdapter
     Friend WithEvents OleDbCommand5 As System.Data.OleDb.OleDbCommand
     Friend WithEvents pnlHint As System.Windows.Forms.Panel

@@ -118,45 +118,45 @@ Public Class PettyCashSettlementForm
         lbSYSBH.Text = IIf(lbSYSBH.Text = "", "0", lbSYSBH.Text)
         Dim sBH1 As String = readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnowyue'"), "")
         Dim sBH1nian As String = readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnownian'"), "")
-        SettlementGrid.DataSource = edtForm.Mainds
+        dgvJSD.DataSource = edtForm.Mainds
         adpMain.SelectCommand.Connection = pubConn
-        SettlementGrid.Tag = myhashTab.Item("DGRDDET1").ToString.Trim
+        dgvJSD.Tag = myhashTab.Item("DGRDDET1").ToString.Trim
         adpMain.SelectCommand.CommandText = "SELECT * FROM vTbysjsd WHERE ISNULL(LEFTDAY,0)=1 "
         adpMain.SelectCommand.CommandText &= "AND ISNULL(CFGH,0)=0"
         adpMain.Fill(edtForm.Mainds, myhashTab.Item("DGRDDET1").ToString.Trim)
-        SettlementGrid.DataMember = myhashTab.Item("DGRDDET1").ToString.Trim
-        initGridColumns(myhashTab!BH, myhashTab!DGRDDET1, SettlementGrid, pubEmpNo, _
+        dgvJSD.DataMember = myhashTab.Item("DGRDDET1").ToString.Trim
+        initGridColumns(myhashTab!BH, myhashTab!DGRDDET1, dgvJSD, pubEmpNo, _
                         edtForm.MultiChkBox, myhashTab!DGRDDET1, _
                         myhashTab!T19 <> "1", myhashTab!T20 <> "1", True)
-        SettlementGrid.DefaultCellStyle.ForeColor = Color.Black
+        dgvJSD.DefaultCellStyle.ForeColor = Color.Black
         dgvView.DefaultCellStyle.ForeColor = Color.Black
         dgvView.AddSpanHeader(4, 5, "本月借款与还款")
         dgvView.AddSpanHeader(9, 5, "本年借款与还款")
         dgvView.AddSpanHeader(14, 5, "本月报销与支出")
         dgvView.AddSpanHeader(19, 5, "本年报销与支出")
-        SettlementGrid.AddSpanHeader(6, 2, "结算前余额")
-        SettlementGrid.AddSpanHeader(8, 3, "本次结算额")
+        dgvJSD.AddSpanHeader(6, 2, "结算前余额")
+        dgvJSD.AddSpanHeader(8, 3, "本次结算额")
         Button5.Enabled = False
         Button6.Enabled = False
         pnlHint.SendToBack()
         tvData.SendToBack()
         addCount()
 
-        AddHandler SettlementGrid.RowPostPaint, New DataGridViewRowPostPaintEventHandler(AddressOf Me.RowPostPaint)
-        AddHandler SettlementGrid.DataError, New DataGridViewDataErrorEventHandler(AddressOf Me.grdDataError)
+        AddHandler dgvJSD.RowPostPaint, New DataGridViewRowPostPaintEventHandler(AddressOf Me.RowPostPaint)
+        AddHandler dgvJSD.DataError, New DataGridViewDataErrorEventHandler(AddressOf Me.grdDataError)
 
         AddHandler dgvView.Scroll, New ScrollEventHandler(AddressOf Me.dgvRefreshTitle)
         AddHandler dgvView.ColumnWidthChanged, New DataGridViewColumnEventHandler(AddressOf Me.ChangedColumnWidth)
-        AddHandler SettlementGrid.Scroll, New ScrollEventHandler(AddressOf Me.dgvRefreshTitle)
-        AddHandler SettlementGrid.ColumnWidthChanged, New DataGridViewColumnEventHandler(AddressOf Me.ChangedColumnWidth)
-        SettlementGrid.ColumnHeadersHeight = 40
-        SettlementGrid.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
+        AddHandler dgvJSD.Scroll, New ScrollEventHandler(AddressOf Me.dgvRefreshTitle)
+        AddHandler dgvJSD.ColumnWidthChanged, New DataGridViewColumnEventHandler(AddressOf Me.ChangedColumnWidth)
+        dgvJSD.ColumnHeadersHeight = 40
+        dgvJSD.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
         dgvView.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
     End Sub
 
 
     Private Sub PettyCashSettlementForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        SettlementGrid.isMergeModel = True
+        dgvJSD.isMergeModel = True
         dgvView.isMergeModel = True
     End Sub
 
@@ -247,14 +247,14 @@ Public Class PettyCashSettlementForm
     End Sub
 
 
-    Private Sub dgvJSD_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles SettlementGrid.CellFormatting
-        If SettlementGrid.Rows.Count < 1 Then
+    Private Sub dgvJSD_CellFormatting(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvJSD.CellFormatting
+        If dgvJSD.Rows.Count < 1 Then
             Return
         End If
-        If Not SettlementGrid.Rows(e.RowIndex).Cells("SHZT") Is Nothing Then
-            If SettlementGrid.Rows(e.RowIndex).Cells("SHZT").Value = "已作废" Then
+        If Not dgvJSD.Rows(e.RowIndex).Cells("SHZT") Is Nothing Then
+            If dgvJSD.Rows(e.RowIndex).Cells("SHZT").Value = "已作废" Then
                 e.CellStyle.BackColor = Color.Khaki
-                SettlementGrid.Rows(e.RowIndex).ReadOnly = True
+                dgvJSD.Rows(e.RowIndex).ReadOnly = True
             End If
         End If
     End Sub
@@ -465,31 +465,31 @@ Public Class PettyCashSettlementForm
         AllMonthsButton.FlatStyle = FlatStyle.Standard
     End Sub
 
-    Private Sub dgvJSD_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SettlementGrid.CellClick
+    Private Sub dgvJSD_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvJSD.CellClick
         Dim treebm As String = ""
         Dim xfrm As ufrmBill
-        If SettlementGrid.CurrentRow Is Nothing Or SettlementGrid.CurrentCell Is Nothing Or e.ColumnIndex < 0 Then
+        If dgvJSD.CurrentRow Is Nothing Or dgvJSD.CurrentCell Is Nothing Or e.ColumnIndex < 0 Then
             Return
         End If
-        If SettlementGrid.Columns(e.ColumnIndex).GetType.Name <> "DataGridViewButtonColumn" Then
+        If dgvJSD.Columns(e.ColumnIndex).GetType.Name <> "DataGridViewButtonColumn" Then
             Return
         End If
         treebm = readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnownian'"), "")
         treebm &= readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnowyue'"), "")
-        If readValue(SettlementGrid.CurrentRow.Cells("YER").Value, "") <> treebm.Replace(" ", "") Then
+        If readValue(dgvJSD.CurrentRow.Cells("YER").Value, "") <> treebm.Replace(" ", "") Then
             MessageBox.Show(readValue("非本月的结算单不允许作废！", ShowTyp))
             Return
         End If
-        If Not SettlementGrid.CurrentRow.Cells("SHJG").Value Then
+        If Not dgvJSD.CurrentRow.Cells("SHJG").Value Then
             MessageBox.Show(readValue("已作废的结算单不允许操作！", ShowTyp))
             Return
         End If
         xfrm = New ufrmBill()
         xfrm.vISNEW = 1
-        xfrm.vZHID = SettlementGrid.CurrentRow.Cells("CFGH").Value
-        xfrm.vITEMID = SettlementGrid.CurrentRow.Cells("CFGH").Value
-        xfrm.vSYSBH = SettlementGrid.CurrentRow.Cells("SYSBH").Value
-        xfrm.vMONTH = SettlementGrid.CurrentRow.Cells("YER").Value
+        xfrm.vZHID = dgvJSD.CurrentRow.Cells("CFGH").Value
+        xfrm.vITEMID = dgvJSD.CurrentRow.Cells("CFGH").Value
+        xfrm.vSYSBH = dgvJSD.CurrentRow.Cells("SYSBH").Value
+        xfrm.vMONTH = dgvJSD.CurrentRow.Cells("YER").Value
         xfrm.ShowDialog()
         CurrentMonthButton_Click(CurrentMonthButton, e)
         edtForm.Mainds.Tables(myhashTab!MASTTAB).Clear()
