@@ -26,7 +26,7 @@ Partial Public Class ufrmFindOne
     Friend WithEvents btnFind As System.Windows.Forms.Button
     Friend WithEvents cmsGrid As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents tmsFindFirst As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ExceptShowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmsSaveList As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmsPop As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents bsMain As System.Windows.Forms.BindingSource
     Friend BillState As TBillState = TBillState.bsBrowse
@@ -39,7 +39,7 @@ Partial Public Class ufrmFindOne
         AddHandler btnFind.Click, AddressOf btnFind_Click
         AddHandler TextBox1.KeyDown, AddressOf TextBox1_KeyDown
         AddHandler tmsFindFirst.Click, AddressOf tmsFindFirst_Click
-        AddHandler ExceptShowToolStripMenuItem.Click, AddressOf ExceptShowToolStripMenuItem_Click
+        AddHandler tmsSaveList.Click, AddressOf tmsSaveList_Click
         AddHandler dgvView.MouseUp, AddressOf GridMouseUp
     End Sub
 
@@ -58,7 +58,7 @@ Partial Public Class ufrmFindOne
         Me.dgvView = New System.Windows.Forms.DataGridView
         Me.cmsGrid = New System.Windows.Forms.ContextMenuStrip
         Me.tmsFindFirst = New System.Windows.Forms.ToolStripMenuItem("查找第一笔")
-        Me.ExceptShowToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem("保存列表修改")
+        Me.tmsSaveList = New System.Windows.Forms.ToolStripMenuItem("保存列表修改")
         Me.cmsPop = New System.Windows.Forms.ContextMenuStrip
         Me.dat = New System.Windows.Forms.MonthCalendar
         Me.bsMain = New System.Windows.Forms.BindingSource
@@ -96,7 +96,7 @@ Partial Public Class ufrmFindOne
         '
         'dgvView: the list, bound to the module's master table
         '
-        Me.cmsGrid.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tmsFindFirst, Me.ExceptShowToolStripMenuItem})
+        Me.cmsGrid.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tmsFindFirst, Me.tmsSaveList})
         Me.dgvView.ContextMenuStrip = Me.cmsGrid
         Me.dgvView.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvView.AllowUserToAddRows = False

@@ -142,7 +142,7 @@ Partial Public Class ufrmFindOne
             dgvView.AutoResizeColumns()
         End If
     End Sub
-    Private Sub ExceptShowToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tmsSaveList_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If myhashTab("ISBILL") <> "T" Then
             Me.edtForm.MainAdpt.Update(Me.edtForm.Mainds, myhashTab("MASTTAB"))
         End If
