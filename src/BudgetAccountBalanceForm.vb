@@ -8,7 +8,6 @@ Public Class BudgetAccountBalanceForm
     Inherits ufrmRepOne
 
 
-    Private strDefsel As String
 
     Friend Overrides Function oInitData() As Boolean
         '主界面打开之前,设置打印文件名与格式,以及操作编号
@@ -248,7 +247,7 @@ Public Class BudgetAccountBalanceForm
             If tvData.SelectedNode.GetNodeCount(True) <= 0 Then
                 intLayer = 0
             ElseIf Not tvData.SelectedNode.LastNode Is Nothing Then
-                intLayer = CInt(tvData.SelectedNode.LastNode.Level - tvData.SelectedNode.Level)
+                intLayer = tvData.SelectedNode.LastNode.Level - tvData.SelectedNode.Level
             Else
                 intLayer = 2
             End If
@@ -260,7 +259,7 @@ Public Class BudgetAccountBalanceForm
                     pubStrTmp2 = " where " & strwhe
                     pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab("MGRDTAB")
                     pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
-                    pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
+                    pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.Trim = "", "", " and (" & edtForm.Buildwhe.Trim & ")")
                     pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                     edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
                     edtForm.Mainds.Tables.Item(myhashTab("MASTTAB")).Clear()

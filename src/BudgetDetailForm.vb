@@ -1,7 +1,6 @@
 Imports MicoLibrary
 Imports MicoLibrary.sysUtils
 Public Class BudgetDetailForm
-    Dim strDefsel As String
     ''' <summary>
     ''' 初始化一些数据
     ''' </summary>
@@ -167,9 +166,9 @@ Public Class BudgetDetailForm
         ' Each node text begins with a bracketed code, which tvData_AfterSelect parses into the
         ' TYPBH filter.
         Dim myNd1 As TreeNode = tvData.Nodes.Add(readValue("[0]辅助核算", ShowTyp))
-        myNd1.Nodes.Add(CStr(1), readValue("[KH]客户", ShowTyp)) : myNd1.Nodes.Add(CStr(2), readValue("[GS]供商", ShowTyp))
-        myNd1.Nodes.Add(CStr(3), readValue("[BM]部门", ShowTyp)) : myNd1.Nodes.Add(CStr(4), readValue("[RY]人员", ShowTyp))
-        myNd1.Nodes.Add(CStr(5), readValue("[CK]仓库", ShowTyp)) : myNd1.Nodes.Add(CStr(6), readValue("[WL]物料", ShowTyp))
+        myNd1.Nodes.Add("1", readValue("[KH]客户", ShowTyp)) : myNd1.Nodes.Add("2", readValue("[GS]供商", ShowTyp))
+        myNd1.Nodes.Add("3", readValue("[BM]部门", ShowTyp)) : myNd1.Nodes.Add("4", readValue("[RY]人员", ShowTyp))
+        myNd1.Nodes.Add("5", readValue("[CK]仓库", ShowTyp)) : myNd1.Nodes.Add("6", readValue("[WL]物料", ShowTyp))
         dgvView.DefaultCellStyle.ForeColor = Color.Black
         dgvView.MergeColumnNames.Add("TYPBH")
         dgvView.MergeColumnNames.Add("TYPNAM")
@@ -242,7 +241,7 @@ Public Class BudgetDetailForm
             pubStrTmp2 = " where " & strTmp
             pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim() = "", "*", edtForm.Mainsel.Trim()) & " from " & myhashTab("MGRDTAB")
             pubStrTmp2 += returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
-            pubStrTmp2 += returnStr(edtForm.Buildwhe.ToString().Trim() = "", "", " and (" & edtForm.Buildwhe.ToString().Trim() & ")")
+            pubStrTmp2 += returnStr(edtForm.Buildwhe.Trim() = "", "", " and (" & edtForm.Buildwhe.Trim() & ")")
             ' With MASTKEY set, this reads " where (1=1) and KEY in (select CODENAM from
             ' SEARCHTABNAM where (TYPBH=...) and Limitwhe and (Buildwhe))".
             pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString().Trim() = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString().Trim() = "", "sysbh", myhashTab("MASTKEY").ToString().Trim())) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"

@@ -1,7 +1,6 @@
 Imports MicoLibrary
 Imports MicoLibrary.sysUtils
 Public Class BudgetFundSummaryForm
-    Dim strDefsel As String
 
     Friend Overrides Function oInitData() As Boolean
         edtForm.FormKind = 1
@@ -267,7 +266,7 @@ Public Class BudgetFundSummaryForm
     Private Sub tvData_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvData.AfterSelect
         If tvData.SelectedNode Is Nothing Then Return
 
-        Dim lev, i As Integer
+        Dim lev As Integer
         Dim strName, strBH As String
         If tvData.SelectedNode.GetNodeCount(True) <= 0 Then
             lev = 0
@@ -278,8 +277,6 @@ Public Class BudgetFundSummaryForm
         End If
 
         If lev <= 1 Then
-            i = tvData.SelectedNode.Text.IndexOf("]")
-            strName = tvData.SelectedNode.Text.Substring(i + 1, tvData.SelectedNode.Text.Length - i - 1).Trim
             strBH = readValue(ParseBH(CStr(tvData.SelectedNode.Tag), True), "")
 
             If DepartmentRadio.Checked Then
@@ -298,7 +295,7 @@ Public Class BudgetFundSummaryForm
                 pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab("MGRDTAB")
                 pubStrTmp2 = pubStrTmp2 & _
                     returnStr(edtForm.Limitwhe = "", "", " and (" & edtForm.Limitwhe & ")") & _
-                    returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
+                    returnStr(edtForm.Buildwhe.Trim = "", "", " and (" & edtForm.Buildwhe.Trim & ")")
                 pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                 edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
 
@@ -358,7 +355,7 @@ Public Class BudgetFundSummaryForm
         ElseIf e.KeyChar.ToString.Trim = "-" And CType(sender, TextBox).Text.IndexOf("-") >= 0 Then
             e.Handled = True
         Else
-            e.Handled = (IsNumeric(e.KeyChar) Or e.KeyChar.ToString.Trim = "." Or e.KeyChar = Chr(8) Or e.KeyChar.ToString.Trim = "-") = False
+            e.Handled = (IsNumeric(e.KeyChar) Or e.KeyChar.ToString.Trim = "." Or e.KeyChar = vbBack Or e.KeyChar.ToString.Trim = "-") = False
         End If
     End Sub
 

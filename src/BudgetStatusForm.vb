@@ -3,7 +3,6 @@ Imports MicoLibrary.sysUtils
 Public Class BudgetStatusForm
     Inherits ufrmRepOne
 
-    Dim strDefsel As String
 #Region "按钮处理"
 
 #Region "新"
@@ -363,7 +362,7 @@ Public Class BudgetStatusForm
                     sysUtils.pubStrTmp1 = "select " & returnStr(Me.edtForm.Mainsel.Trim = "", "*", Me.edtForm.Mainsel.Trim) & " from "
                     sysUtils.pubStrTmp1 = sysUtils.pubStrTmp1 & myhashTab("MGRDTAB")
                     sysUtils.pubStrTmp2 = sysUtils.pubStrTmp2 & returnStr(Me.edtForm.Limitwhe = "", "", " and (" & Me.edtForm.Limitwhe & ")")
-                    sysUtils.pubStrTmp2 = sysUtils.pubStrTmp2 & returnStr(Me.edtForm.Buildwhe.ToString.Trim = "", "", " and (" & Me.edtForm.Buildwhe.ToString.Trim & ")")
+                    sysUtils.pubStrTmp2 = sysUtils.pubStrTmp2 & returnStr(Me.edtForm.Buildwhe.Trim = "", "", " and (" & Me.edtForm.Buildwhe.Trim & ")")
 
                     ' The collected conditions run against SEARCHTABNAM, and the main view returns
                     ' the rows whose MASTKEY is in that result.
@@ -527,7 +526,7 @@ Public Class BudgetStatusForm
         ElseIf e.KeyChar.ToString.Trim = "-" And CType(sender, TextBox).Text.IndexOf("-") >= 0 Then
             e.Handled = True
         Else
-            If IsNumeric(e.KeyChar) Or e.KeyChar.ToString.Trim = "." Or e.KeyChar = Chr(8) Or e.KeyChar.ToString.Trim = "-" Then
+            If IsNumeric(e.KeyChar) Or e.KeyChar.ToString.Trim = "." Or e.KeyChar = vbBack Or e.KeyChar.ToString.Trim = "-" Then
                 e.Handled = False
             Else
                 e.Handled = True
@@ -536,7 +535,6 @@ Public Class BudgetStatusForm
     End Sub
 
     Private Sub udDept_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles udDept.Click, udDept.ValueChanged
-        Dim intX As Int32 = 0
         Dim strTmp As String = ""
         ' The rebuild runs only when the lookup returns a non-empty NAMSTR. That requires a
         ' tbysdept row flagged ISUP = 1, or an empty tbysdept.

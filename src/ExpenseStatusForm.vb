@@ -2,7 +2,6 @@ Imports MicoLibrary.sysUtils
 Imports System.Data.OleDb
 Public Class ExpenseStatusForm
     Inherits MYERP.ufrmRepOne
-    Private strDefsel As String
 
     Friend Overrides Function oInitData() As Boolean
         edtForm.FormKind = 1
@@ -312,7 +311,7 @@ Public Class ExpenseStatusForm
                     pubStrTmp1 = "select " + returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) +
                                 " from " & myhashTab("MGRDTAB")
                     pubStrTmp2 = pubStrTmp2 + returnStr(edtForm.Limitwhe = "", "", " and (" + edtForm.Limitwhe + ")")
-                    pubStrTmp2 = pubStrTmp2 + returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" + edtForm.Buildwhe.ToString.Trim + ")")
+                    pubStrTmp2 = pubStrTmp2 + returnStr(edtForm.Buildwhe.Trim = "", "", " and (" + edtForm.Buildwhe.Trim + ")")
                     ' Rows are chosen by key membership in a subquery over SEARCHTABNAM. The tree
                     ' condition and the filters are therefore evaluated against that table, not
                     ' the displayed view.
@@ -485,7 +484,6 @@ Public Class ExpenseStatusForm
     Private Sub udDept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udDept.Click, udDept.ValueChanged
         Dim strSQL As String, objComm As OleDbCommand
         Dim objDataRow As DataRow
-        Dim ePar As Integer = 0
         Dim strPar As String = ""
         ' The where clause matches only when tbysdept has a row with ISUP = 1 or has no rows at
         ' all. Every row inserted below carries ISUP = 0.

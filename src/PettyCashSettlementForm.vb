@@ -116,8 +116,6 @@ Public Class PettyCashSettlementForm
         dgvView.MergeColumnNames.Add("KMMC")
         lbSYSBH.Text = readValue(getFieldValue("tbyssysxm", "top 1 sysbh", "where 1=1"), "")
         lbSYSBH.Text = IIf(lbSYSBH.Text = "", "0", lbSYSBH.Text)
-        Dim sBH1 As String = readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnowyue'"), "")
-        Dim sBH1nian As String = readValue(getFieldValue("tbcwparam", "valstr", " where namstr='ysnownian'"), "")
         dgvJSD.DataSource = edtForm.Mainds
         adpMain.SelectCommand.Connection = pubConn
         dgvJSD.Tag = myhashTab.Item("DGRDDET1").ToString.Trim
@@ -291,14 +289,14 @@ Public Class PettyCashSettlementForm
             pubStrTmp2 = " where " & treebm
             pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab!MGRDTAB
             pubStrTmp2 &= returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
-            pubStrTmp2 &= returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
+            pubStrTmp2 &= returnStr(edtForm.Buildwhe.Trim = "", "", " and (" & edtForm.Buildwhe.Trim & ")")
             pubStrTmp2 = IIf(myhashTab.Item("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab.Item("MASTKEY").ToString.Trim = "", "sysbh", myhashTab.Item("MASTKEY").ToString.Trim)) & " in (select " & myhashTab!CODENAM & " from " & myhashTab!SEARCHTABNAM & pubStrTmp2 & ")"
             edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
             edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNo", pubEmpNo)
             edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNO", pubEmpNo)
-            edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNam", Convert.ToString(pubEmpNam).Replace("'", "''"))
+            edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@EmpNam", pubEmpNam.Replace("'", "''"))
             edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@DepNo", pubDepNo)
-            edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@DepNam", Convert.ToString(pubDepNam).Replace("'", "''"))
+            edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@DepNam", pubDepNam.Replace("'", "''"))
             edtForm.MainAdpt.SelectCommand.CommandText = edtForm.MainAdpt.SelectCommand.CommandText.Replace("@DepId", pubDepId)
             edtForm.Mainds.Tables(myhashTab!MASTTAB).Clear()
             If myhashTab!ISBILL <> "T" Then
@@ -442,7 +440,6 @@ Public Class PettyCashSettlementForm
         If dgvView.CurrentRow Is Nothing Or dgvView.CurrentCell Is Nothing Then
             Return
         End If
-        intNumber = 0
         strNumber = readValue(dgvView.CurrentRow.Cells("YER").Value, "")
         treebm = readValue(dgvView.CurrentRow.Cells("E3ITEM").Value, "")
         treebm = IIf(treebm = "", "0", treebm)
@@ -498,9 +495,7 @@ Public Class PettyCashSettlementForm
             addCount()
         End If
     End Sub
-    Private intNumber As Integer = 0
     Private strNumber As String = ""
-    Private strDefsel As String = ""
     Private Sub PreviousMonthButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviousMonthButton.Click
         Dim treebm As String, iYer As String, iYer1 As String
         If edtForm.Mainds.Tables(myhashTab!DGRDDET1.ToString.Trim) Is Nothing = False Then
@@ -511,16 +506,15 @@ Public Class PettyCashSettlementForm
         End If
         iYer1 = strNumber
         If iYer1.Substring(4, 2) = "01" Then '年份修改
-            iYer = CType(Convert.ToInt32(iYer1.Substring(0, 4)) - 1, Integer).ToString.Trim & "12"
+            iYer = (Convert.ToInt32(iYer1.Substring(0, 4)) - 1).ToString & "12"
             iYer = iYer.Replace(" ", "")
         Else
-            iYer = "00" & CType(Convert.ToInt32(iYer1.Substring(4, 2)) - 1, Integer).ToString.Trim
+            iYer = "00" & (Convert.ToInt32(iYer1.Substring(4, 2)) - 1).ToString
             iYer = iYer.Replace(" ", "")
             iYer = iYer.Substring(iYer.Length - 2, 2)
-            iYer = iYer1.Substring(0, 4).ToString.Trim & iYer
+            iYer = iYer1.Substring(0, 4).Trim & iYer
             iYer = iYer.Replace(" ", "")
         End If
-        intNumber -= 1
         strNumber = iYer
         treebm = readValue(dgvView.CurrentRow.Cells("E3ITEM").Value, "")
         treebm = IIf(treebm = "", "0", treebm)
@@ -553,16 +547,15 @@ Public Class PettyCashSettlementForm
         End If
         iYer1 = strNumber
         If iYer1.Substring(4, 2) = "12" Then '年份修改
-            iYer = CType(Convert.ToInt32(iYer1.Substring(0, 4)) + 1, Integer).ToString.Trim & "01"
+            iYer = (Convert.ToInt32(iYer1.Substring(0, 4)) + 1).ToString & "01"
             iYer = iYer.Replace(" ", "")
         Else
-            iYer = "00" & CType(Convert.ToInt32(iYer1.Substring(4, 2)) + 1, Integer).ToString.Trim
+            iYer = "00" & (Convert.ToInt32(iYer1.Substring(4, 2)) + 1).ToString
             iYer = iYer.Replace(" ", "")
             iYer = iYer.Substring(iYer.Length - 2, 2)
-            iYer = iYer1.Substring(0, 4).ToString.Trim & iYer
+            iYer = iYer1.Substring(0, 4).Trim & iYer
             iYer = iYer.Replace(" ", "")
         End If
-        intNumber += 1
         strNumber = iYer
         treebm = readValue(dgvView.CurrentRow.Cells("E3ITEM").Value, "")
         treebm = IIf(treebm = "", "0", treebm)
@@ -593,7 +586,6 @@ Public Class PettyCashSettlementForm
         If dgvView.CurrentRow Is Nothing Then
             Return
         End If
-        intNumber = 0
         strNumber = readValue(dgvView.CurrentRow.Cells("YER").Value, "")
         treebm = readValue(dgvView.CurrentRow.Cells("E3ITEM").Value, "")
         treebm = IIf(treebm = "", "0", treebm)
@@ -625,7 +617,6 @@ Public Class PettyCashSettlementForm
             MsgBox(readValue("请在右上表格中点击账户名称！", ShowTyp))
             Return
         End If
-        intNumber = 0
         strNumber = readValue(dgvView.CurrentRow.Cells("YER").Value, "")
         treebm = readValue(dgvView.CurrentRow.Cells("E3ITEM").Value, "")
         treebm = IIf(treebm = "", "0", treebm)

@@ -95,7 +95,7 @@ Partial Public Class ufrmFindOne
         End If
         Dim rtmp As String = ""
         rtmp = getFieldValue(myhashTab("MASTTAB").ToString.Trim, "sysbh", " where (SYSBH=" & Me.lbSysbh.Text.Trim & ") " & returnStr(conTmp.Trim = "", "", " and " & conTmp.Trim))
-        If rtmp.ToString.Trim = "" Then
+        If rtmp.Trim = "" Then
             MsgBox(readValue("处理未能执行！", ShowTyp))
             Exit Sub
         End If
@@ -131,7 +131,7 @@ Partial Public Class ufrmFindOne
         pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab("MGRDTAB")
 
         pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
-        pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
+        pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.Trim = "", "", " and (" & edtForm.Buildwhe.Trim & ")")
         pubStrTmp2 = " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
 
         Me.edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
@@ -243,8 +243,7 @@ Partial Public Class ufrmFindOne
 
         '新增资料的时候，清除资料处理信息
         Public Function AddData(ByVal blCopy As Boolean) As Boolean Implements IEditForm.AddData
-            Dim ActFom As Form, NewForm As ufrmFindOne
-            ActFom = System.Windows.Forms.Form.ActiveForm
+            Dim NewForm As ufrmFindOne
             NewForm = CType(ufrmMain.ActiveMdiChild, ufrmFindOne)
             If blCopy = False Then
                 ClearControl(EditContain1)
@@ -264,8 +263,7 @@ Partial Public Class ufrmFindOne
 
         '流程查询
         Public Function LookFlow(ByVal modelBH As Long, ByVal intSYSBH As Long) As Boolean
-            Dim ActFom As Form, NewForm As ufrmFindOne, tmpfrm As ufrmShowtip
-            ActFom = System.Windows.Forms.Form.ActiveForm
+            Dim NewForm As ufrmFindOne, tmpfrm As ufrmShowtip
             NewForm = CType(ufrmMain.ActiveMdiChild, ufrmFindOne)
             tmpfrm = New ufrmShowtip
             With tmpfrm
@@ -282,9 +280,8 @@ Partial Public Class ufrmFindOne
         End Function
         '手写签字
         Public Function ChkData(ByVal conTmp As Control) As Boolean Implements IEditForm.ChkData
-            Dim ActFom As Form, NewForm As ufrmFindOne
+            Dim NewForm As ufrmFindOne
             Dim nowpot As Point
-            ActFom = System.Windows.Forms.Form.ActiveForm
             NewForm = CType(ufrmMain.ActiveMdiChild, ufrmFindOne)
             '手写签字
             nowpot.X = 0 : nowpot.Y = conTmp.Height
@@ -302,9 +299,8 @@ Partial Public Class ufrmFindOne
         End Function
         '手写签字
         Public Function UnChkData(ByVal conTmp As Control) As Boolean
-            Dim ActFom As Form, NewForm As ufrmFindOne
+            Dim NewForm As ufrmFindOne
             Dim nowpot As Point
-            ActFom = System.Windows.Forms.Form.ActiveForm
             NewForm = CType(ufrmMain.ActiveMdiChild, ufrmFindOne)
             '手写签字
             nowpot.X = 0 : nowpot.Y = conTmp.Height

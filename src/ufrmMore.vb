@@ -43,7 +43,7 @@ Public Class ufrmMore
         DetAdpt.Fill(DsMain, DetTab)
     End Sub
 
-    Private Sub bsMain_CurrentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsMain.CurrentChanged
+    Private Sub ufrmMore_CurrentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsMain.CurrentChanged
         If DetAdpt.SelectCommand.Connection IsNot Nothing Then FillLines()
     End Sub
 

@@ -1,7 +1,6 @@
 Imports MicoLibrary
 Public Class ufrmYsKmyeb_Y
 #Region "加载"
-    Private strDefsel As String
     Private Sub addCount()
         '增加最後一行汇总
         If DsMain.Tables(myhashTab("MASTTAB").ToString).Rows.Count > 0 Then
@@ -265,7 +264,7 @@ Public Class ufrmYsKmyeb_Y
                 '生成查询命令，并获取数据至内存表中
                 pubStrTmp1 = "select " & returnStr(edtForm.Mainsel.Trim = "", "*", edtForm.Mainsel.Trim) & " from " & myhashTab("MGRDTAB")
                 pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Limitwhe = "", "", " and " & edtForm.Limitwhe)
-                pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.ToString.Trim = "", "", " and (" & edtForm.Buildwhe.ToString.Trim & ")")
+                pubStrTmp2 = pubStrTmp2 & returnStr(edtForm.Buildwhe.Trim = "", "", " and (" & edtForm.Buildwhe.Trim & ")")
                 '双模块
                 pubStrTmp2 = IIf(myhashTab("MASTKEY").ToString.Trim = "", " where (1=1) and " & "sysbh", " where (1=1) and " & IIf(myhashTab("MASTKEY").ToString.Trim = "", "sysbh", myhashTab("MASTKEY").ToString.Trim)) & " in (select " & myhashTab("CODENAM") & " from " & myhashTab("SEARCHTABNAM") & pubStrTmp2 & ")"
                 edtForm.MainAdpt.SelectCommand.CommandText = pubStrTmp1 & pubStrTmp2 & edtForm.Buildord
@@ -337,7 +336,7 @@ Public Class ufrmYsKmyeb_Y
         If e.KeyChar.ToString.Trim = "." And CType(sender, TextBox).Text.IndexOf(".") >= 0 Then e.Handled = True : Exit Sub
         If e.KeyChar.ToString.Trim = "-" And CType(sender, TextBox).Text.IndexOf("-") >= 0 Then e.Handled = True : Exit Sub
 
-        If IsNumeric(e.KeyChar) Or e.KeyChar.ToString.Trim = "." Or e.KeyChar = Chr(8) Or e.KeyChar.ToString.Trim = "-" Then
+        If IsNumeric(e.KeyChar) Or e.KeyChar.ToString.Trim = "." Or e.KeyChar = vbBack Or e.KeyChar.ToString.Trim = "-" Then
             e.Handled = False
         Else
             e.Handled = True
