@@ -1,7 +1,6 @@
 Imports MicoLibrary.sysUtils
 Imports System.math
 Imports System.Data.OleDb
-Imports Microsoft.Reporting.WinForms
 
 Public Class BudgetAccountBalanceForm
 

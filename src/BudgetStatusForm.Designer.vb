@@ -640,7 +640,7 @@ Partial Class BudgetStatusForm
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 14.0!)
         Me.ClientSize = New System.Drawing.Size(892, 476)
         Me.ForeColor = System.Drawing.Color.Black
-        Me.Name = "ufrmYsXmyeb"
+        Me.Name = "BudgetStatusForm"
         Me.tcMain.ResumeLayout(False)
         Me.tabPage1.ResumeLayout(False)
         Me.pnlShowClient.ResumeLayout(False)

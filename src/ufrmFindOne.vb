@@ -165,7 +165,7 @@ Partial Public Class ufrmFindOne
     ''' </summary>
     Private Sub PHandler(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim GhTmp1 As String = ""
-        Dim PicAc As PictureBox
+        Dim PicAc As PictureBox = Nothing
         Dim ex As Exception
         '9.经办人
         If edtForm.HJ1_GH Is Nothing = False Then
